@@ -9,4 +9,11 @@ public sealed partial class AppInfo {
     /// Version data of the entry assembly, read once when the type is first used.
     /// </summary>
     static FileVersionInfo fileVersionInfo = FileVersionInfo.GetVersionInfo(Assembly.GetEntryAssembly().Location);
+
+    /// <summary>
+    /// Window title: the product name and version of the entry assembly.
+    /// </summary>
+    public static string GetTitle() {
+        return fileVersionInfo.ProductName + " " + fileVersionInfo.ProductVersion;
+    }
 }
