@@ -18,10 +18,10 @@ namespace ImageResizer
 
         public BitmapImage Cut_Image()
         {
-            // Crop size is the decoded size minus the margins, e.g. 800 wide with 100 left and 50
+            // Crop size is the pixel size minus the margins, e.g. 800 wide with 100 left and 50
             // right gives a 650-pixel-wide crop starting at x = 100.
-            int BreiteVorher = Image.DecodePixelWidth - (Pos_Links + Pos_Rechts);
-            int Höhevorher = Image.DecodePixelHeight - (Pos_Oben + Pos_Unten);
+            int BreiteVorher = Image.PixelWidth - (Pos_Links + Pos_Rechts);
+            int Höhevorher = Image.PixelHeight - (Pos_Oben + Pos_Unten);
             CroppedBitmap cropped = new CroppedBitmap(Image, new Int32Rect(Pos_Links, Pos_Oben, BreiteVorher, Höhevorher));
             MemoryStream stream = new MemoryStream();
 

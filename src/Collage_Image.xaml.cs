@@ -155,7 +155,7 @@ namespace ImageResizer
 
                     // The drag data holds a CollageBild under the FileDrop format, not a file
                     // list, so only drags started by another tile carry a usable source.
-                    CollageBild Drag_source = (CollageBild)e.Data.GetData(DataFormats.FileDrop);
+                    CollageBild Drag_source = e.Data.GetData(DataFormats.FileDrop) as CollageBild;
                     if (Drag_source == null || AktiveImage == null)
                         return;
 
@@ -184,7 +184,7 @@ namespace ImageResizer
 
                 // This is reached after the swap and also when the data has no FileDrop entry; the
                 // early return above skips it.
-                Finisch_Drop(this, e);
+                OnFinisch_Drop(e);
             }
             catch (Exception ee)
             {

@@ -10,14 +10,15 @@ namespace ImageResizer
     {
         /// <summary>
         /// Factors read when a filter is built, so changes apply only to filters built afterwards;
-        /// Zurücksetzen sets all to 1, where each adjustment filter leaves colours unchanged.
+        /// they start at 1, as Zurücksetzen sets them, where each adjustment filter leaves colours
+        /// unchanged.
         /// </summary>
-        public static float Brightness_Value { get; set; }
-        public static float Contrast_Value { get; set; }
-        public static float Saturation_Value { get; set; }
-        public static float Red_Value { get; set; }
-        public static float Green_Value { get; set; }
-        public static float Blue_Value { get; set; }
+        public static float Brightness_Value { get; set; } = 1f;
+        public static float Contrast_Value { get; set; } = 1f;
+        public static float Saturation_Value { get; set; } = 1f;
+        public static float Red_Value { get; set; } = 1f;
+        public static float Green_Value { get; set; } = 1f;
+        public static float Blue_Value { get; set; } = 1f;
 
         public static void Zurücksetzen()
         {

@@ -36,7 +36,7 @@ namespace ImageResizer.Collagen
                 AktiveItem = new DropDown_Collage_Item();
                 AktiveItem.Background_Image = item.Background_Image;
                 AktiveItem.Beschreibung = item.Beschreibung;
-                item.Background = Einstellungen.Aktive_Brush;
+                item.BG_Grid.Background = Einstellungen.Aktive_Brush;
             }
             BG_Grid.Children.Add(item);
 
