@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
@@ -109,7 +110,7 @@ namespace ImageResizer
         {
             SchriftArt = new Typeface("Arial");
             txt_Beschriften.FontFamily = SchriftArt.FontFamily;
-            box_Schriften.SelectedItem = "Arial";
+            box_Schriften.SelectedItem = box_Schriften.Items.Cast<ListBoxItem>().FirstOrDefault(i => i.Content.ToString() == "Arial");
 
             Farbe = Brushes.Black;
             txt_Beschriften.Foreground = Farbe;

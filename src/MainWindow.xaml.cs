@@ -27,9 +27,7 @@ namespace ImageResizer
 
         public static void Start_Bericht(string path)
         {
-            // OpenOrCreate does not truncate, so an existing LogFile.txt is overwritten from its
-            // start and any longer old content stays at the end.
-            fs = new FileStream(System.IO.Path.Combine(path, "LogFile.txt"), FileMode.OpenOrCreate);
+            fs = new FileStream(System.IO.Path.Combine(path, "LogFile.txt"), FileMode.Create);
             wr = new StreamWriter(fs);
             
             var Bericht_Header = new System.Text.StringBuilder();
