@@ -709,8 +709,47 @@ namespace ImageResizer
             // Sized to the photo's pixel size at 96 DPI, so one drawing unit is one pixel and
             // every offset below is in pixels.
             RenderTargetBitmap _renderTargetBitmap = new RenderTargetBitmap(width, height, 96, 96, PixelFormats.Default);
+            _renderTargetBitmap.Render(Beschriftung_Zeichnen(width, height, Links_Oben, Rechts_Oben, Links_Unten, Rechts_Unten, Mitte));
+            //rendering gibt ein bitmapSource zurück
+            //diese schickt man in einen memory stream
+            //welches dann zu einem bitmap image wird - für BackgroundImage
 
 
+            #region BitmapSource to BitmapImage
+            using (var stream = new MemoryStream())
+            {
+                var encoder = new PngBitmapEncoder();
+                encoder.Frames.Add(BitmapFrame.Create(_renderTargetBitmap));
+                encoder.Save(stream);
+
+                var bitmapImage = new System.Windows.Media.Imaging.BitmapImage();
+
+                bitmapImage.BeginInit();
+                // OnLoad reads the whole stream during EndInit. This is what allows the stream to
+                // be closed right after; with a deferred cache option the image would read from a
+                // closed stream.
+                bitmapImage.CacheOption = BitmapCacheOption.OnLoad;
+                bitmapImage.StreamSource = stream;
+                bitmapImage.EndInit();
+                stream.Close();
+
+
+                // Uniform like the photo brush in Set_AktiveImage. Both bitmaps have the same
+                // pixel size, so the overlay lines up with the photo.
+                ImageBrush Aktive_Beschriftung_ = new ImageBrush(bitmapImage);
+                Aktive_Beschriftung_.Stretch = Stretch.Uniform;
+                Aktive_Beschriftung.Background = Aktive_Beschriftung_;
+            }
+            #endregion
+        }
+
+        /// <summary>
+        /// Zeichnet die fünf übergebenen Positionen für ein Foto von width x height Pixeln; die
+        /// Parameter tragen die Namen der Felder, die der Editor übergibt. MainWindow übergibt die
+        /// Positionen aus CutImages.
+        /// </summary>
+        public DrawingVisual Beschriftung_Zeichnen(int width, int height, BeschriftungsBild Links_Oben, BeschriftungsBild Rechts_Oben, BeschriftungsBild Links_Unten, BeschriftungsBild Rechts_Unten, BeschriftungsBild Mitte)
+        {
             DrawingVisual visual = new DrawingVisual();
 
             using (DrawingContext dc = visual.RenderOpen())
@@ -912,38 +951,7 @@ namespace ImageResizer
 
                 dc.Close();
             }
-            _renderTargetBitmap.Render(visual);
-            //rendering gibt ein bitmapSource zurück
-            //diese schickt man in einen memory stream
-            //welches dann zu einem bitmap image wird - für BackgroundImage
-
-
-            #region BitmapSource to BitmapImage
-            using (var stream = new MemoryStream())
-            {
-                var encoder = new PngBitmapEncoder();
-                encoder.Frames.Add(BitmapFrame.Create(_renderTargetBitmap));
-                encoder.Save(stream);
-
-                var bitmapImage = new System.Windows.Media.Imaging.BitmapImage();
-
-                bitmapImage.BeginInit();
-                // OnLoad reads the whole stream during EndInit. This is what allows the stream to
-                // be closed right after; with a deferred cache option the image would read from a
-                // closed stream.
-                bitmapImage.CacheOption = BitmapCacheOption.OnLoad;
-                bitmapImage.StreamSource = stream;
-                bitmapImage.EndInit();
-                stream.Close();
-
-
-                // Uniform like the photo brush in Set_AktiveImage. Both bitmaps have the same
-                // pixel size, so the overlay lines up with the photo.
-                ImageBrush Aktive_Beschriftung_ = new ImageBrush(bitmapImage);
-                Aktive_Beschriftung_.Stretch = Stretch.Uniform;
-                Aktive_Beschriftung.Background = Aktive_Beschriftung_;
-            }
-            #endregion
+            return visual;
         }
 
 
