@@ -162,16 +162,15 @@ namespace ImageResizer
             bild.EndInit();
             Original_Größe = new System.Windows.Size(bild.PixelWidth, bild.PixelHeight);
 
-            BitmapSource quelle = bild;
+            BitmapImage ergebnis = bild;
             if (Cut.Cutt)
             {
-                quelle = new CroppedBitmap(bild, new Int32Rect(
+                ergebnis = Zu_BitmapImage(new CroppedBitmap(bild, new Int32Rect(
                     bild.PixelWidth * Cut.Links / 100,
                     bild.PixelHeight * Cut.Oben / 100,
                     bild.PixelWidth * (100 - Cut.Links - Cut.Rechts) / 100,
-                    bild.PixelHeight * (100 - Cut.Oben - Cut.Unten) / 100));
+                    bild.PixelHeight * (100 - Cut.Oben - Cut.Unten) / 100)));
             }
-            BitmapImage ergebnis = Zu_BitmapImage(quelle);
 
             // Gleiche Reihenfolge wie ColorSetting_Grid.SetPreview; 1.0 lässt das Bild unverändert.
             if (Show_Filters)
