@@ -605,7 +605,7 @@ namespace ImageResizer
 				// keeps the earlier output folder.
 				if (OutputDir.Length == 0)
 				{
-					OutputDir = InputDir + "\\Resized";
+					OutputDir = Path.Combine(InputDir, "Resized");
 				}
 				String odLabel = "Input Directory: " + InputDir, idLabel = "Output Directory: " + OutputDir;
 				
@@ -660,7 +660,7 @@ namespace ImageResizer
 			{
 				if (filenameFilter.IsMatch(fi.Name))
 				{
-					FileInfo check = new FileInfo (OutputDir + "\\" + fi.Name);
+					FileInfo check = new FileInfo (Path.Combine(OutputDir, fi.Name));
 					// With suppressExisting, a file is hidden when a same-named file is already in
 					// the output folder. This is how "Show Unprocessed Files Only" works.
 					if (suppressExisting && check.Exists) continue;
@@ -813,8 +813,8 @@ namespace ImageResizer
 			for (int i = 0; i < InputFilesListBox.CheckedIndices.Count; i++)
 			{
 				string simpleFilename = InputFilesListBox.Items[InputFilesListBox.CheckedIndices[i]].ToString();
-				string inputFilename = InputDir + "\\" + simpleFilename;
-				string outputFilename = OutputDir + "\\" + simpleFilename;
+				string inputFilename = Path.Combine(InputDir, simpleFilename);
+				string outputFilename = Path.Combine(OutputDir, simpleFilename);
 
 				if (OnFilenameChangeEvent != null)
 					OnFilenameChangeEvent(this, new ResizeFilenameArgs(simpleFilename));
@@ -857,7 +857,7 @@ namespace ImageResizer
 
 
 			CurrentFilenameLabel.Text = "Current File:\n    " + e.filename;
-			Bitmap thumb = new Bitmap (InputDir + "\\" + e.filename);
+			Bitmap thumb = new Bitmap (Path.Combine(InputDir, e.filename));
 			
 			// Fits the whole image inside the box with its proportions kept. A 1600x1200 image in
 			// a 248x272 box gives min(0.155, 0.227) = 0.155, which draws 248x186. Images smaller
