@@ -86,13 +86,13 @@ namespace ImageResizer
 					m_autoResize = true;
 					return;
 				}
-				else if (TryGetArgValue(arg, SizeOption, out arg))
+				else if (TryGetArgValue(arg, SizeOption, out string value))
 				{
 					// A size option with no number, or one that fails to parse, still leaves 1024
 					// in place.
 					m_size = 1024;
 					int intValue;
-					if (int.TryParse(arg, out intValue))
+					if (int.TryParse(value, out intValue))
 					{
 						m_size = intValue;
 						return;

@@ -180,7 +180,7 @@ namespace ImageResizer
                 }
 
                 // Save the custom size in the registry
-                using (var key = Registry.CurrentUser.OpenSubKey(@"SOFTWARE\Fennonix\Resizer", true))
+                using (var key = Registry.CurrentUser.CreateSubKey(@"SOFTWARE\Fennonix\Resizer"))
                 {
                     var keyValue = DefaultSize;
                     // The preset sizes 320, 640, 800 and 1024 are stored as 0, so only a size

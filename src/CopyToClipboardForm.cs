@@ -168,9 +168,12 @@ namespace ImageResizer
             try
             {
                 // The clipboard needs an STA thread, so this runs here on the UI thread rather
-                // than in DoWork.
-                Clipboard.SetImage(this.m_image);
-                this.statusLabel.Text = "Done! Image is now in the clipboard.";
+                // than in DoWork. A failed load leaves no image and keeps its message.
+                if (this.m_image != null)
+                {
+                    Clipboard.SetImage(this.m_image);
+                    this.statusLabel.Text = "Done! Image is now in the clipboard.";
+                }
             }
             catch
             {

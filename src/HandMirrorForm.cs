@@ -190,6 +190,8 @@ namespace ImageResizer
         {
             ReportDirectoryFileProgress();
             m_doneScanningDirectories = true;
+            // The last file batch may have ended before this; finish its check now.
+            if (!fileScanWorker.IsBusy) fileScanWorker_RunWorkerCompleted(sender, e);
         }
 
         private void ReportDirectoryFileProgress()
@@ -265,6 +267,7 @@ namespace ImageResizer
                 {
                     m_doneScanningFiles = true;
                     scanLabel.Text = string.Format(Strings.FileScanCompleteFound0Files, m_totalFiles);
+                    FinishIfDone();
                 }
             }
         }
@@ -288,13 +291,21 @@ namespace ImageResizer
             // On the last file, the bars are reset and the controls become usable again.
             if (newCount == m_totalFiles)
             {
-                this.Invoke(new MethodInvoker(() =>
-                {
-                    processProgress.Value = 0;
-                    scanProgress.Value = 0;
-                    convertLabel.Text = Strings.Done;
-                    this.EnableControls(true);
-                }));
+                this.Invoke(new MethodInvoker(FinishIfDone));
+            }
+        }
+
+        /// <summary>
+        /// Runs on the UI thread; done only once file scanning has ended and every found file is processed.
+        /// </summary>
+        private void FinishIfDone()
+        {
+            if (m_doneScanningFiles && m_processedFiles == m_totalFiles)
+            {
+                processProgress.Value = 0;
+                scanProgress.Value = 0;
+                convertLabel.Text = Strings.Done;
+                this.EnableControls(true);
             }
         }
 

@@ -100,7 +100,7 @@ namespace ImageResizer {
 					break;
 				default:
 					customRadio.Checked = true;
-					customSizeTextBox.Text = Config.Current.DefaultSize.ToString();
+					customSizeTextBox.Text = targetSize.ToString();
 					break;
 			}
 
@@ -110,7 +110,7 @@ namespace ImageResizer {
 			//For automatic conversion, set the values and run the conversion
 			if (m_commandLine.AutoResize) {
 				//If image size or target is invalid, show the error and exit
-				if (Config.Current.DefaultSize == 0 || Config.Current.DefaultTarget == Target.NotSet) {
+				if (Config.Current.DefaultSize == 0 || Config.Current.DefaultTarget == Target.None) {
 					ShowMessageBox(Resources.Strings.Message_SetDefaults, Resources.Strings.MessageBoxCaption, MessageBoxIcon.Information, MessageBoxButtons.OK);
 				} else {
 					// Automatic resizing skips thumbnail loading altogether.
@@ -131,7 +131,7 @@ namespace ImageResizer {
 				string sourceFileName = m_commandLine.FileNames[i];
 				string targetFileName = Path.GetFileNameWithoutExtension(sourceFileName);
 				string ext = Path.GetExtension(sourceFileName);
-				string dirName = Path.GetDirectoryName(sourceFileName);
+				string dirName = Path.GetDirectoryName(Path.GetFullPath(sourceFileName));
 				switch (m_target) {
 					case Target.ResizedFolder:
 						dirName = Path.Combine(dirName, "Resized");
