@@ -165,10 +165,11 @@ public sealed partial class BatchProgressForm: Form {
             
             foreach (string path in request.GetFileList()) {
                 // Unregistered copies hit the limit message once five images have been counted.
-                // ProcessedCount is static, so it keeps counting across batches.
+                // ProcessedCount is static, so it keeps counting across batches. Both calls run on
+                // the UI thread; closing aborts this worker.
                 if (!RetryPolicy.IsRegistered() && RetryPolicy.ProcessedCount >= 5) {
-                    MessageBox.Show(this, MainForm.LimitMessage, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
-                    Close();
+                    this.Invoke(new UiCallback(() => MessageBox.Show(this, MainForm.LimitMessage, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)));
+                    this.Invoke(new UiCallback(Close));
                 }
                 
                 RetryPolicy.ProcessedCount++;
@@ -177,10 +178,13 @@ public sealed partial class BatchProgressForm: Form {
                 SetResolution(fileIndex, path);
                 this.Invoke(new UiCallback(UpdateProgress));
                 
-                // The stream is closed when the using block ends, right after decoding.
+                // The stream is closed when the using block ends, right after decoding, so the
+                // decoded image is copied into one that no longer reads from it.
                 using (FileStream fs = new FileStream(path, FileMode.Open, FileAccess.Read)) {
                     try {
-                        image = System.Drawing.Image.FromStream(fs);
+                        using (System.Drawing.Image decoded = System.Drawing.Image.FromStream(fs)) {
+                            image = new Bitmap(decoded);
+                        }
                     } catch (ArgumentException) {
                         this.Invoke(new UiCallback(ShowInvalidImageTypeMessage));
                         continue;
@@ -278,10 +282,11 @@ public sealed partial class BatchProgressForm: Form {
     
     /// <summary>
     /// The worker is started before ShowDialog, because ShowDialog blocks until the worker or the
-    /// user closes the form.
+    /// user closes the form. The handle is created first, so the worker's Invoke calls have a window.
     /// </summary>
     public void Run() {
         BatchJob request = new BatchJob(filePathList, toPath, jobState);
+        CreateHandle();
         
         work_thread = new Thread(new ParameterizedThreadStart(RunJob));
         work_thread.Start(request);
@@ -330,6 +335,18 @@ public sealed partial class BatchProgressForm: Form {
             this.fileList = fileList;
             this.desPath = desPath;
             this.jobState = jobState;
+        }
+
+        public BatchOptions GetJobState() {
+            return jobState;
+        }
+
+        public List<string> GetFileList() {
+            return fileList;
+        }
+
+        public string GetDesPath() {
+            return desPath;
         }
     }
 }

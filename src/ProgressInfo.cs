@@ -1,0 +1,5 @@
+/// <summary>
+/// Progress state kept by ProgressDialog.
+/// </summary>
+public sealed class ProgressInfo {
+}
