@@ -3,6 +3,8 @@ using System.IO;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
+using System.Windows.Forms;
+using GlobalForms.Tests;
 using Xunit;
 
 namespace ImageResizer.Tests
@@ -10,10 +12,10 @@ namespace ImageResizer.Tests
     public class CheckNewVersionTests : ImageResizerTestBase
     {
         [Fact]
-        public void CheckAgainstTheStandInSavesTheCheckTime()
+        public void NewerVersionShowsItsMessageCancelTurnsChecksOffAndTheCheckTimeIsSaved()
         {
             string file = Path.Combine(Dir, "VersionInfo.xml");
-            File.WriteAllText(file, "<VersionInfo><V1><Version>0.1</Version></V1></VersionInfo>");
+            File.WriteAllText(file, "<VersionInfo><V1><Version>99.0</Version></V1></VersionInfo>");
             TcpListener free = new TcpListener(IPAddress.Loopback, 0);
             free.Start();
             int port = ((IPEndPoint)free.LocalEndpoint).Port;
@@ -23,6 +25,8 @@ namespace ImageResizer.Tests
             string saved = "";
             IWebProxy proxy = WebRequest.DefaultWebProxy;
             WebRequest.DefaultWebProxy = new WebProxy("127.0.0.1", port);
+            string today = "<LastUpdateCheck>" + DateTime.UtcNow.ToString("yyyy-MM-dd");
+            MessageBoxCloser closer = new MessageBoxCloser("New version available (99.0)", DialogResult.Cancel);
             try
             {
                 Config.Current.LastUpdateCheck = DateTime.UtcNow.AddDays(-8);
@@ -36,15 +40,17 @@ namespace ImageResizer.Tests
                     catch (IOException)
                     {
                     }
-                    return saved.Contains("</Config>");
+                    return saved.Contains(today) && saved.Contains("</Config>");
                 });
             }
             finally
             {
                 WebRequest.DefaultWebProxy = proxy;
+                closer.Dispose();
             }
 
-            Assert.Contains("<LastUpdateCheck>" + DateTime.UtcNow.ToString("yyyy-MM-dd"), saved);
+            Assert.Equal(1, closer.Count);
+            Assert.Contains("<CheckForNewVersion>false</CheckForNewVersion>", saved);
         }
     }
 }

@@ -4,6 +4,7 @@ using System.Drawing.Imaging;
 using System.IO;
 using System.Text;
 using System.Windows.Forms;
+using GlobalForms.Tests;
 using Microsoft.Win32;
 using Xunit;
 
@@ -39,7 +40,7 @@ namespace ImageResizer.Tests
         }
 
         [Fact]
-        public void TargetsPlaceFilesInResizedFolderOtherFolderOrOverTheSource()
+        public void TargetsPlaceFilesInResizedFolderOtherFolderOrOverTheSourceOnceConfirmed()
         {
             string file = MakeImage("a.jpg", 400, 300, ImageFormat.Jpeg);
             Resize(Args(file), f => Check(f, "filesInResizedRadio"));
@@ -49,16 +50,38 @@ namespace ImageResizer.Tests
                 Get<TextBox>(f, "customLocationTextBox").Text = Path.Combine(Dir, "out");
                 Check(f, "resizeTo640Radio");
             });
-            Resize(Args(file), f =>
+            // Overwrite without "Overwrite files" asks first; the list closer keeps a skipped file from hanging the test.
+            using (MessageBoxCloser ask = new MessageBoxCloser("Reeze!", DialogResult.Yes))
+            using (new MessageBoxCloser("ImageResizer", DialogResult.OK))
             {
-                Check(f, "overwriteOriginalRadio");
-                Get<CheckBox>(f, "overwriteCheckbox").Checked = true;
-                Check(f, "resizeTo320Radio");
-            });
+                Resize(Args(file), f =>
+                {
+                    Check(f, "overwriteOriginalRadio");
+                    Check(f, "resizeTo320Radio");
+                });
+                Assert.Equal(1, ask.Count);
+            }
 
             Assert.Equal(new Size(400, 300), SizeOf("Resized/a.jpg", ImageFormat.Jpeg));
             Assert.Equal(new Size(400, 300), SizeOf("out/a.jpg", ImageFormat.Jpeg));
             Assert.Equal(new Size(320, 240), SizeOf("a.jpg", ImageFormat.Jpeg));
+        }
+
+        [Fact]
+        public void ExistingTargetsAreSkippedAndFailedFilesListed()
+        {
+            string file = MakeImage("a.jpg", 400, 300, ImageFormat.Jpeg);
+            Directory.CreateDirectory(Path.Combine(Dir, "Resized"));
+            MakeImage("Resized/a.jpg", 50, 50, ImageFormat.Jpeg);
+            File.WriteAllText(Path.Combine(Dir, "bad.jpg"), "not an image");
+            using (MessageBoxCloser closer = new MessageBoxCloser("ImageResizer", DialogResult.OK))
+            {
+                Resize(Args(file, "bad.jpg"), f => Check(f, "filesInResizedRadio"));
+                Assert.Equal(2, closer.Count);
+            }
+
+            Assert.Equal(new Size(50, 50), SizeOf("Resized/a.jpg", ImageFormat.Jpeg));
+            Assert.False(File.Exists(Path.Combine(Dir, "Resized", "bad.jpg")));
         }
 
         [Fact]
