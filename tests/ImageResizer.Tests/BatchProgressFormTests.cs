@@ -4,6 +4,7 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
 using System.Windows.Forms;
+using ImageResizer.Tests;
 using Xunit;
 
 namespace GlobalForms.Tests
@@ -63,72 +64,84 @@ namespace GlobalForms.Tests
         [Fact]
         public void RunResizesEachImageUnderPrefixAndName()
         {
-            Run(new BatchOptions { fileNamePrefix = "small_", width = 40, height = 30 }, Image("red.png", Color.Red), Image("blue.png", Color.Blue));
-
-            using (var red = new Bitmap(Output("small_red")))
+            UiThread.Run(() =>
             {
-                Assert.Equal(new Size(40, 30), red.Size);
-                Assert.True(red.GetPixel(20, 15).R > 200);
-            }
-            Assert.True(ColorOf(Output("small_blue")).B > 200);
-            Assert.Equal(2, RetryPolicy.ProcessedCount);
+                Run(new BatchOptions { fileNamePrefix = "small_", width = 40, height = 30 }, Image("red.png", Color.Red), Image("blue.png", Color.Blue));
+
+                using (var red = new Bitmap(Output("small_red")))
+                {
+                    Assert.Equal(new Size(40, 30), red.Size);
+                    Assert.True(red.GetPixel(20, 15).R > 200);
+                }
+                Assert.True(ColorOf(Output("small_blue")).B > 200);
+                Assert.Equal(2, RetryPolicy.ProcessedCount);
+            });
         }
 
         [Fact]
         public void CounterStartsAtStartValueInItsFormatAndSkipsUnreadableImages()
         {
-            string bad = Path.Combine(dir, "bad.png");
-            File.WriteAllText(bad, "not an image");
-            var options = new BatchOptions { outputNamingType = 1, fileNamePrefix = "p", numberingStartValue = 7, precision = "000", width = 8, height = 8 };
-
-            using (var closer = new MessageBoxCloser(messageCaption, DialogResult.OK))
+            UiThread.Run(() =>
             {
-                Run(options, Image("a.png", Color.Red), bad, Image("b.png", Color.Blue));
-                Assert.Equal(1, closer.Count);
-            }
+                string bad = Path.Combine(dir, "bad.png");
+                File.WriteAllText(bad, "not an image");
+                var options = new BatchOptions { outputNamingType = 1, fileNamePrefix = "p", numberingStartValue = 7, precision = "000", width = 8, height = 8 };
 
-            Assert.True(ColorOf(Output("p007")).R > 200);
-            Assert.True(ColorOf(Output("p008")).B > 200);
-            Assert.False(File.Exists(Output("p009")));
+                using (var closer = new MessageBoxCloser(messageCaption, DialogResult.OK))
+                {
+                    Run(options, Image("a.png", Color.Red), bad, Image("b.png", Color.Blue));
+                    Assert.Equal(1, closer.Count);
+                }
+
+                Assert.True(ColorOf(Output("p007")).R > 200);
+                Assert.True(ColorOf(Output("p008")).B > 200);
+                Assert.False(File.Exists(Output("p009")));
+            });
         }
 
         [Fact]
         public void OverwriteQuestionYesOverwritesNoSkipsAndCancelEndsTheBatch()
         {
-            var options = new BatchOptions { width = 8, height = 8 };
-            Run(options, Image("x.png", Color.Red), Image("y.png", Color.Red), Image("z.png", Color.Red));
-            RetryPolicy.ProcessedCount = 0;
-
-            using (var closer = new MessageBoxCloser(StringDecoder.Decode(-282971584), DialogResult.Yes, DialogResult.No, DialogResult.Cancel))
+            UiThread.Run(() =>
             {
-                Run(options, Image("x.png", Color.Blue), Image("y.png", Color.Blue), Image("z.png", Color.Blue), Image("w.png", Color.Blue));
-                Assert.Equal(3, closer.Count);
-            }
+                var options = new BatchOptions { width = 8, height = 8 };
+                Run(options, Image("x.png", Color.Red), Image("y.png", Color.Red), Image("z.png", Color.Red));
+                RetryPolicy.ProcessedCount = 0;
 
-            Assert.True(ColorOf(Output("x")).B > 200);
-            Assert.True(ColorOf(Output("y")).R > 200);
-            Assert.True(ColorOf(Output("z")).R > 200);
-            Assert.False(File.Exists(Output("w")));
+                using (var closer = new MessageBoxCloser(StringDecoder.Decode(-282971584), DialogResult.Yes, DialogResult.No, DialogResult.Cancel))
+                {
+                    Run(options, Image("x.png", Color.Blue), Image("y.png", Color.Blue), Image("z.png", Color.Blue), Image("w.png", Color.Blue));
+                    Assert.Equal(3, closer.Count);
+                }
+
+                Assert.True(ColorOf(Output("x")).B > 200);
+                Assert.True(ColorOf(Output("y")).R > 200);
+                Assert.True(ColorOf(Output("z")).R > 200);
+                Assert.False(File.Exists(Output("w")));
+            });
         }
 
         [Fact]
         public void UnregisteredCopyStopsAfterFiveImagesWithTheLimitMessage()
         {
-            var files = new List<string>();
-            for (int i = 0; i < 7; i++)
+            UiThread.Run(() =>
             {
-                files.Add(Image("g" + i + ".png", Color.Green));
-            }
+                var files = new List<string>();
+                for (int i = 0; i < 7; i++)
+                {
+                    files.Add(Image("g" + i + ".png", Color.Green));
+                }
 
-            using (var closer = new MessageBoxCloser(messageCaption, DialogResult.OK))
-            {
-                Run(new BatchOptions { width = 8, height = 8 }, files.ToArray());
-                Assert.Equal(1, closer.Count);
-            }
+                using (var closer = new MessageBoxCloser(messageCaption, DialogResult.OK))
+                {
+                    Run(new BatchOptions { width = 8, height = 8 }, files.ToArray());
+                    Assert.Equal(1, closer.Count);
+                }
 
-            Assert.True(File.Exists(Output("g4")));
-            Assert.False(File.Exists(Output("g5")));
-            Assert.Equal(5, RetryPolicy.ProcessedCount);
+                Assert.True(File.Exists(Output("g4")));
+                Assert.False(File.Exists(Output("g5")));
+                Assert.Equal(5, RetryPolicy.ProcessedCount);
+            });
         }
     }
 }

@@ -19,19 +19,25 @@ namespace ImageResizer.Tests
         [Fact]
         public void CopiesTheResizedImageAndFadesOut()
         {
-            CopyToClipboardForm form = Run("-clipboard", "-size:100", MakeImage("a.jpg", 400, 300, ImageFormat.Jpeg));
+            UiThread.Run(() =>
+            {
+                CopyToClipboardForm form = Run("-clipboard", "-size:100", MakeImage("a.jpg", 400, 300, ImageFormat.Jpeg));
 
-            Assert.Equal(new Size(100, 75), Get<Image>(form, "m_image").Size);
-            Assert.Equal("Done! Image is now in the clipboard.", Get<Label>(form, "statusLabel").Text);
-            Assert.True(Clipboard.ContainsImage());
+                Assert.Equal(new Size(100, 75), Get<Image>(form, "m_image").Size);
+                Assert.Equal("Done! Image is now in the clipboard.", Get<Label>(form, "statusLabel").Text);
+                Assert.True(Clipboard.ContainsImage());
+            });
         }
 
         [Fact]
         public void FailedLoadKeepsItsMessage()
         {
-            CopyToClipboardForm form = Run("-clipboard", "missing.jpg");
+            UiThread.Run(() =>
+            {
+                CopyToClipboardForm form = Run("-clipboard", "missing.jpg");
 
-            Assert.Equal("Failed to load image.", Get<Label>(form, "statusLabel").Text);
+                Assert.Equal("Failed to load image.", Get<Label>(form, "statusLabel").Text);
+            });
         }
     }
 }

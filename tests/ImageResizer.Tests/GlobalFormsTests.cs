@@ -1,4 +1,5 @@
 using System.Windows.Forms;
+using ImageResizer.Tests;
 using Xunit;
 
 namespace GlobalForms.Tests
@@ -9,20 +10,23 @@ namespace GlobalForms.Tests
         [Fact]
         public void MainSettingsAndProgressFormsOpenWithTheirControls()
         {
-            using (var main = new global::MainForm())
-            using (var settings = new SettingsForm())
-            using (var progress = new ProgressDialog(main))
+            UiThread.Run(() =>
             {
-                main.Show();
-                settings.Show();
-                progress.Show();
+                using (var main = new global::MainForm())
+                using (var settings = new SettingsForm())
+                using (var progress = new ProgressDialog(main))
+                {
+                    main.Show();
+                    settings.Show();
+                    progress.Show();
 
-                Assert.Equal(global::MainForm.DefaultTitle, main.Text);
-                Assert.Equal(4, ((ComboBox)main.Controls.Find("comboBox1", true)[0]).Items.Count);
-                Assert.Equal(10, ((ComboBox)main.Controls.Find("comboBox2", true)[0]).Items.Count);
-                Assert.True(settings.Controls.Find("numericUpDown5", true)[0].Visible);
-                Assert.True(progress.Controls.Find("progressBar", true)[0].Visible);
-            }
+                    Assert.Equal(global::MainForm.DefaultTitle, main.Text);
+                    Assert.Equal(4, ((ComboBox)main.Controls.Find("comboBox1", true)[0]).Items.Count);
+                    Assert.Equal(10, ((ComboBox)main.Controls.Find("comboBox2", true)[0]).Items.Count);
+                    Assert.True(settings.Controls.Find("numericUpDown5", true)[0].Visible);
+                    Assert.True(progress.Controls.Find("progressBar", true)[0].Visible);
+                }
+            });
         }
     }
 }

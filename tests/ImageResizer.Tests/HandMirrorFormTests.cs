@@ -24,28 +24,34 @@ namespace ImageResizer.Tests
         [Fact]
         public void MirrorsTheSubfolderJpegsIntoTheTarget()
         {
-            Directory.CreateDirectory(Path.Combine(Dir, "src/A/B"));
-            MakeImage("src/A/x.jpg", 400, 300, ImageFormat.Jpeg);
-            MakeImage("src/A/B/y.jpg", 300, 400, ImageFormat.Jpeg);
-            MakeImage("src/top.jpg", 400, 300, ImageFormat.Jpeg);
-
-            using (HandMirrorForm form = Process("src"))
+            UiThread.Run(() =>
             {
-                Assert.Equal(new Size(320, 240), SizeOf("out/A/x.jpg", ImageFormat.Jpeg));
-                Assert.Equal(new Size(240, 320), SizeOf("out/A/B/y.jpg", ImageFormat.Jpeg));
-                Assert.False(File.Exists(Path.Combine(Dir, "out/top.jpg")));
-            }
+                Directory.CreateDirectory(Path.Combine(Dir, "src/A/B"));
+                MakeImage("src/A/x.jpg", 400, 300, ImageFormat.Jpeg);
+                MakeImage("src/A/B/y.jpg", 300, 400, ImageFormat.Jpeg);
+                MakeImage("src/top.jpg", 400, 300, ImageFormat.Jpeg);
+
+                using (HandMirrorForm form = Process("src"))
+                {
+                    Assert.Equal(new Size(320, 240), SizeOf("out/A/x.jpg", ImageFormat.Jpeg));
+                    Assert.Equal(new Size(240, 320), SizeOf("out/A/B/y.jpg", ImageFormat.Jpeg));
+                    Assert.False(File.Exists(Path.Combine(Dir, "out/top.jpg")));
+                }
+            });
         }
 
         [Fact]
         public void TreeWithoutFilesEndsDoneWithControlsEnabled()
         {
-            Directory.CreateDirectory(Path.Combine(Dir, "empty/A"));
-
-            using (HandMirrorForm form = Process("empty"))
+            UiThread.Run(() =>
             {
-                Assert.True(Get<Button>(form, "processButton").Enabled);
-            }
+                Directory.CreateDirectory(Path.Combine(Dir, "empty/A"));
+
+                using (HandMirrorForm form = Process("empty"))
+                {
+                    Assert.True(Get<Button>(form, "processButton").Enabled);
+                }
+            });
         }
     }
 }

@@ -7,14 +7,17 @@ namespace ImageResizer.Tests
         [Fact]
         public void FolderAndDebugFlagsOpenHandMirrorAndDebugWindows()
         {
-            bool mirror = false, debug = false;
-            WhenOpen<HandMirrorForm>(f => { mirror = true; f.Close(); });
-            RunMain("-folder");
-            WhenOpen<DebugForm>(f => { debug = true; f.Close(); });
-            RunMain("-debug");
+            UiThread.Run(() =>
+            {
+                bool mirror = false, debug = false;
+                WhenOpen<HandMirrorForm>(f => { mirror = true; f.Close(); });
+                RunMain("-folder");
+                WhenOpen<DebugForm>(f => { debug = true; f.Close(); });
+                RunMain("-debug");
 
-            Assert.True(mirror);
-            Assert.True(debug);
+                Assert.True(mirror);
+                Assert.True(debug);
+            });
         }
     }
 }
