@@ -23,7 +23,20 @@ namespace ImageResizer.Tests
                 int port = ((IPEndPoint)free.LocalEndpoint).Port;
                 free.Stop();
                 new Thread(() => UpdateServer.Main(new[] { file, port.ToString() })) { IsBackground = true }.Start();
-                Thread.Sleep(500);
+                PumpUntil(() =>
+                {
+                    try
+                    {
+                        using (WebClient client = new WebClient { Proxy = null })
+                        {
+                            return client.DownloadString("http://127.0.0.1:" + port + "/VersionInfo.xml").Contains("99.0");
+                        }
+                    }
+                    catch (WebException)
+                    {
+                        return false;
+                    }
+                });
                 string saved = "";
                 IWebProxy proxy = WebRequest.DefaultWebProxy;
                 WebRequest.DefaultWebProxy = new WebProxy("127.0.0.1", port);
