@@ -3,6 +3,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.Windows.Forms;
+using System.Windows.Forms.VisualStyles;
 using System.IO;
 using System.Text.RegularExpressions;
 using System.Threading;
@@ -666,14 +667,15 @@ namespace ImageResizer
 					if (suppressExisting && check.Exists) continue;
 
 					InputFilesListBox.Items.Add(fi.Name);
-					thisWidth = (int) G.MeasureString(fi.Name, F).Width;
+					thisWidth = TextRenderer.MeasureText(G, fi.Name, F).Width;
 					if (thisWidth > maxWidth)
 						maxWidth = thisWidth;
 				}
 			}
 
-			// Columns are as wide as the longest name, so multi-column layout does not clip names.
-			InputFilesListBox.ColumnWidth = maxWidth;
+			// Columns hold each item's check box and the longest name, so multi-column layout does
+			// not clip names.
+			InputFilesListBox.ColumnWidth = maxWidth + CheckBoxRenderer.GetGlyphSize(G, CheckBoxState.UncheckedNormal).Width;
 			EditSelectHelper(true);
 		}
 		
@@ -938,7 +940,7 @@ namespace ImageResizer
 			try
 			{
 				Bitmap InputBitmap = new Bitmap(InputPath);
-				double RatioX, RatioY;
+				double RatioY;
 				int NewX, NewY;
 				switch (ResizeMode)
 				{
@@ -963,11 +965,11 @@ namespace ImageResizer
 					default:
 						// The same ratio is applied to both sides, so proportions are kept. A
 						// target of 320 on 1600x1200 gives 0.2, which is 320x240. A target larger
-						// than the longest side enlarges the image.
-						RatioX = (double) MaximumDimensionEntry.Value /
-								(InputBitmap.Width > InputBitmap.Height ? InputBitmap.Width : InputBitmap.Height);
-						NewX = (int) (InputBitmap.Width * RatioX);
-						NewY = (int) (InputBitmap.Height * RatioX);
+						// than the longest side enlarges the image. Each side is multiplied before it
+						// is divided, so the longest side equals the target exactly.
+						int Longest = InputBitmap.Width > InputBitmap.Height ? InputBitmap.Width : InputBitmap.Height;
+						NewX = (int) (InputBitmap.Width * MaximumDimensionEntry.Value / Longest);
+						NewY = (int) (InputBitmap.Height * MaximumDimensionEntry.Value / Longest);
 						break;
 				}
 

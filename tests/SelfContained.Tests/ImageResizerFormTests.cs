@@ -7,6 +7,7 @@ using System.Linq;
 using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
+using System.Windows.Forms.VisualStyles;
 using ImageResizer;
 using Xunit;
 
@@ -87,6 +88,8 @@ namespace SelfContained.Tests
             CheckedListBox list = Get<CheckedListBox>("InputFilesListBox");
             Assert.Equal(new[] { "a.png", "b.jpg" }, list.Items.Cast<string>());
             Assert.Equal(2, list.CheckedItems.Count);
+            using (Graphics graphics = list.CreateGraphics())
+                Assert.True(list.ColumnWidth > graphics.MeasureString("b.jpg", list.Font).Width + CheckBoxRenderer.GetGlyphSize(graphics, CheckBoxState.UncheckedNormal).Width);
             Assert.Equal("Output Directory: " + Path.Combine(dir, "Resized"), Get<Label>("OutputDirectoryLabel").Text);
 
             Choose("FileSetOutputDir", Path.Combine(dir, "out"));
@@ -111,7 +114,7 @@ namespace SelfContained.Tests
         }
 
         [Theory]
-        [InlineData("ResizeMaxDimension", "MaximumDimensionEntry", 50, 50, 25)]          // the longest side becomes the entry
+        [InlineData("ResizeMaxDimension", "MaximumDimensionEntry", 29, 29, 14)]          // the longest side becomes the entry
         [InlineData("ResizeDimensionPercentage", "DimensionPercentageEntry", 10, 20, 10)] // each side by the percentage
         [InlineData("ResizeAreaPercentage", "AreaPercentageEntry", 25, 100, 50)]         // each side by its square root
         [InlineData("ResizeExactSize", "ExactWidthEntry", 30, 30, 480)]                  // the entered width and height
