@@ -162,6 +162,7 @@ public sealed partial class BatchProgressForm: Form {
             BatchJob request = (BatchJob)stateInfo;
             BatchOptions jobState = request.GetJobState();
             int fileIndex = 0;
+            int filePosition = 0;
             
             foreach (string path in request.GetFileList()) {
                 // Unregistered copies hit the limit message once five images have been counted.
@@ -174,8 +175,8 @@ public sealed partial class BatchProgressForm: Form {
                 
                 RetryPolicy.ProcessedCount++;
             
-                // The index is stored plus one, so the first file shows as 1 of total.
-                SetResolution(fileIndex, path);
+                // The position is stored plus one, so the first file shows as 1 of total.
+                SetResolution(filePosition++, path);
                 this.Invoke(new UiCallback(UpdateProgress));
                 
                 // The stream is closed when the using block ends, right after decoding, so the

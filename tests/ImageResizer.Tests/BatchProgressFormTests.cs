@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using ImageResizer.Tests;
 using Xunit;
@@ -56,9 +57,11 @@ namespace GlobalForms.Tests
             }
         }
 
-        void Run(BatchOptions options, params string[] files)
+        BatchProgressForm Run(BatchOptions options, params string[] files)
         {
-            new BatchProgressForm(new List<string>(files), outDir, options).Run();
+            var form = new BatchProgressForm(new List<string>(files), outDir, options);
+            form.Run();
+            return form;
         }
 
         [Fact]
@@ -89,8 +92,10 @@ namespace GlobalForms.Tests
 
                 using (var closer = new MessageBoxCloser(messageCaption, DialogResult.OK))
                 {
-                    Run(options, Image("a.png", Color.Red), bad, Image("b.png", Color.Blue));
+                    BatchProgressForm form = Run(options, Image("a.png", Color.Red), bad, Image("b.png", Color.Blue));
                     Assert.Equal(1, closer.Count);
+                    // The last file shows as 3 of 3, its place in the list.
+                    Assert.Equal(100, form.Controls.OfType<ProgressBar>().Single().Value);
                 }
 
                 Assert.True(ColorOf(Output("p007")).R > 200);
