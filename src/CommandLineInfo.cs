@@ -62,7 +62,7 @@ namespace ImageResizer
 			if (arg.StartsWith("@"))
 			{
 				using (StreamReader reader = new StreamReader(
-					File.Open(arg.Substring(1), FileMode.Open), Encoding.Unicode))
+					File.OpenRead(arg.Substring(1)), Encoding.Unicode))
 				{
 					string line;
 					while((line = reader.ReadLine()) != null)

@@ -142,6 +142,8 @@ namespace ImageResizer.Tests
             UiThread.Run(() =>
             {
                 File.WriteAllText(Path.Combine(Dir, "args.txt"), "-size:1200\r\na.jpg\r\n", Encoding.Unicode);
+                // Held open for reading elsewhere: the argument file is only read.
+                using (File.OpenRead(Path.Combine(Dir, "args.txt")))
                 using (MainForm custom = new MainForm(Args("@args.txt")))
                 using (MainForm preset = new MainForm(Args("-size:640")))
                 {
