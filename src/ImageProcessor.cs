@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Concurrent;
 using System.ComponentModel;
 using System.Drawing;
 using System.IO;
@@ -7,26 +8,43 @@ using System.Threading;
 namespace ImageResizer
 {
     /// <summary>
-    /// Resizes queued items on pool threads and raises ImageProcessed there once per item, failed
-    /// ones included with their Error set.
+    /// Resizes queued items one at a time on a background thread of its own, so other pool work is
+    /// not held up, and raises ImageProcessed there once per item, failed ones included with their
+    /// Error set.
     /// </summary>
     public class ImageProcessor : Component
     {
         public event EventHandler<ImageProcessorEventArgs> ImageProcessed;
 
+        private readonly BlockingCollection<ImageItemInfo> m_queue = new BlockingCollection<ImageItemInfo>();
+
         public ImageProcessor(IContainer container)
         {
             container.Add(this);
+            Thread thread = new Thread(() =>
+            {
+                foreach (ImageItemInfo item in m_queue.GetConsumingEnumerable())
+                {
+                    Process(item);
+                }
+            });
+            thread.IsBackground = true;
+            thread.Start();
         }
 
         public void AddItem(ImageItemInfo item)
         {
-            ThreadPool.QueueUserWorkItem(Process, item);
+            m_queue.Add(item);
         }
 
-        private void Process(object state)
+        protected override void Dispose(bool disposing)
         {
-            ImageItemInfo item = (ImageItemInfo)state;
+            m_queue.CompleteAdding();
+            base.Dispose(disposing);
+        }
+
+        private void Process(ImageItemInfo item)
+        {
             try
             {
                 using (Image src = Image.FromFile(item.Source))
