@@ -75,8 +75,8 @@ namespace ImageResizer
 
         private void Process()
         {
-            // One trailing backslash is removed so that m_source.Length + 1 later skips exactly
-            // the separator. For example, "C:\Photos\" becomes "C:\Photos" (9 characters).
+            // One trailing separator (\ or /) is removed so that m_source.Length + 1 later skips
+            // exactly the separator. For example, "C:\Photos\" becomes "C:\Photos" (9 characters).
             m_source = SanitizePath(sourceTextBox.Text);
             m_target = SanitizePath(targetTextBox.Text);
             if (resizeTo1024Radio.Checked)
@@ -124,7 +124,7 @@ namespace ImageResizer
         private string SanitizePath(string path)
         {
             path = path.Trim();
-            if (path.EndsWith("\\"))
+            if (path.EndsWith("\\") || path.EndsWith("/"))
             {
                 path = path.Substring(0, path.Length - 1);
             }

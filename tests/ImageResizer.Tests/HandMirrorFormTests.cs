@@ -31,7 +31,7 @@ namespace ImageResizer.Tests
                 MakeImage("src/A/B/y.jpg", 300, 400, ImageFormat.Jpeg);
                 MakeImage("src/top.jpg", 400, 300, ImageFormat.Jpeg);
 
-                using (HandMirrorForm form = Process("src"))
+                using (HandMirrorForm form = Process("src/"))
                 {
                     Assert.Equal(new Size(320, 240), SizeOf("out/A/x.jpg", ImageFormat.Jpeg));
                     Assert.Equal(new Size(240, 320), SizeOf("out/A/B/y.jpg", ImageFormat.Jpeg));
