@@ -863,6 +863,15 @@ namespace ImageResizer
             App.ConvertToImage(imagePath);
         }
 
+        private void BTN_SINGLE_SAVE_MouseDown(object sender, MouseButtonEventArgs e)
+        {
+            if (AktivePreviewImage == string.Empty || AktivePreviewImage == null) return;
+
+            // Without the clipboard flag, ConvertToImage saves the image into a chosen folder.
+            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
+            App.ConvertToImage(new List<string>() { AktivePreviewImage });
+        }
+
         #region Rezise_Move Methoden
 
         private void MOVE_Resize_Grid_MouseMove(object sender, MouseEventArgs e)
