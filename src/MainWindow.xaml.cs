@@ -88,15 +88,6 @@ namespace ImageResizer
             }
         }
 
-        private void Window_Drop(object sender, DragEventArgs e)
-        {
-            string[] dateien = e.Data.GetData(DataFormats.FileDrop) as string[];
-            if (dateien != null)
-            {
-                Bilder_Hinzufügen(dateien);
-            }
-        }
-
         private void Bilder_Hinzufügen(IEnumerable<string> pfade)
         {
             Bilder.AddRange(pfade);
