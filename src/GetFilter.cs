@@ -317,8 +317,13 @@ namespace ImageResizer
             encoder.Frames.Add(BitmapFrame.Create(origImage));
             encoder.Save(memStream);
             
-            // MetaImage to Bitmap
-            System.Drawing.Bitmap origImage_bitmap = new System.Drawing.Bitmap(memStream);
+            // MetaImage to Bitmap, copied into 32 bits: Graphics cannot draw on an indexed (palette)
+            // bitmap, as a GIF or an 8-bit PNG decodes.
+            System.Drawing.Bitmap origImage_bitmap;
+            using (System.Drawing.Bitmap decoded = new System.Drawing.Bitmap(memStream))
+            {
+                origImage_bitmap = new System.Drawing.Bitmap(decoded);
+            }
             
             //Draw Filter on Bitmap
             System.Drawing.Graphics gpu = System.Drawing.Graphics.FromImage(origImage_bitmap);
