@@ -744,9 +744,9 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Zeichnet die fünf übergebenen Positionen für ein Foto von width x height Pixeln; die
-        /// Parameter tragen die Namen der Felder, die der Editor übergibt. MainWindow übergibt die
-        /// Positionen aus CutImages.
+        /// Draws the five given positions for a photo of width x height pixels; the parameters
+        /// carry the names of the fields the editor passes. MainWindow passes the positions from
+        /// CutImages.
         /// </summary>
         public DrawingVisual Beschriftung_Zeichnen(int width, int height, BeschriftungsBild Links_Oben, BeschriftungsBild Rechts_Oben, BeschriftungsBild Links_Unten, BeschriftungsBild Rechts_Unten, BeschriftungsBild Mitte)
         {

@@ -4,7 +4,7 @@ using System.Xml.Serialization;
 namespace ImageResizer
 {
     /// <summary>
-    /// Ein .rsz-Profil: die Beschriftungen aller fünf Positionen als XML.
+    /// A .rsz profile: the captions of all five positions as XML.
     /// </summary>
     public class Beschriftung_Save
     {

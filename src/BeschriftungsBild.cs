@@ -5,14 +5,12 @@ using System.Windows.Media.Imaging;
 namespace ImageResizer
 {
     /// <summary>
-    /// Die gespeicherte Beschriftung oder das Wasserzeichen einer Position, wie Beschriften_Grid
-    /// sie ausgibt.
+    /// The stored caption or watermark of one position, as Beschriften_Grid hands it out.
     /// </summary>
     public class BeschriftungsBild
     {
         /// <summary>
-        /// Gleiche Reihenfolge wie Beschriften_Grid.Position; die Werte werden zwischen beiden
-        /// umgewandelt.
+        /// Same order as Beschriften_Grid.Position; the values are cast between the two.
         /// </summary>
         public enum Position
         {
@@ -43,8 +41,8 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Setzt alles außer Text_Position auf die Grundwerte; TextScale 60 ist der Eintrag "14"
-        /// der Schriftgrößen.
+        /// Sets everything but Text_Position to the defaults; TextScale 60 is the entry "14" of the
+        /// font sizes.
         /// </summary>
         public void Zurücksetzen()
         {
@@ -62,8 +60,8 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Größe des Bildes für ein Foto der Breite width: ProzentBild Prozent der Breite, die Höhe
-        /// im Seitenverhältnis des Bildes.
+        /// Size of the image for a photo of the given width: ProzentBild percent of the width, the
+        /// height in the image's aspect ratio.
         /// </summary>
         public System.Drawing.Size GetImageSize(int width)
         {
@@ -73,7 +71,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Füllt dieses Objekt an Ort und Stelle aus einem gespeicherten Profil.
+        /// Fills this object in place from a stored profile.
         /// </summary>
         public void Load(BeschriftungsBild_Save save)
         {

@@ -4,7 +4,7 @@ using System.Windows.Media.Imaging;
 namespace ImageResizer
 {
     /// <summary>
-    /// Speicherbare Form eines BeschriftungsBild: Schrift als Name, Farbe als Text, Bild als PNG.
+    /// Storable form of a BeschriftungsBild: the font as its name, the colour as text, the image as PNG.
     /// </summary>
     public class BeschriftungsBild_Save
     {
@@ -23,7 +23,7 @@ namespace ImageResizer
         public bool Show_BeschriftungsGRID { get; set; }
 
         /// <summary>
-        /// Für den XmlSerializer beim Laden.
+        /// For the XmlSerializer when loading.
         /// </summary>
         public BeschriftungsBild_Save()
         {

@@ -5,9 +5,8 @@ using System.Windows.Media;
 namespace ImageResizer
 {
     /// <summary>
-    /// Klickbare Schaltfläche als Grid. Der Hintergrund wechselt zwischen Einstellungen.Normal_Brush
-    /// und Einstellungen.Aktive_Brush; ohne gesetzten Hintergrund nimmt er Klicks über einen
-    /// transparenten an. Ohne Größenangabe ist sie mindestens 30 x 30 groß.
+    /// A clickable button as a Grid: its transparent background takes clicks where no content
+    /// lies, it shows the hand cursor, and it is at least 30 x 30 when no size is set.
     /// </summary>
     public class ButtonGrid : Grid
     {

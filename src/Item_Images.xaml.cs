@@ -7,15 +7,15 @@ using System.Windows.Media.Imaging;
 namespace ImageResizer
 {
     /// <summary>
-    /// Interaktionslogik für Item_Images.xaml: ein Eintrag des Imageslider.
+    /// Interaktionslogik für Item_Images.xaml: one entry of the Imageslider.
     /// </summary>
     public partial class Item_Images : UserControl
     {
         private string imageSource;
 
         /// <summary>
-        /// Pfad des Bildes; setzt Dateiname und, wenn ShowPreviewImage gilt, ein kleines
-        /// Vorschaubild. ShowPreviewImage muss also vorher gesetzt sein.
+        /// Path of the image; sets the file name and, when ShowPreviewImage is true, a small
+        /// preview. ShowPreviewImage must therefore be set first.
         /// </summary>
         public string ImageSource
         {
@@ -30,7 +30,7 @@ namespace ImageResizer
                 {
                     BitmapImage vorschau = new BitmapImage();
                     vorschau.BeginInit();
-                    // OnLoad liest die Datei sofort ganz, so bleibt sie nicht gesperrt.
+                    // OnLoad reads the whole file at once, so it does not stay locked.
                     vorschau.CacheOption = BitmapCacheOption.OnLoad;
                     vorschau.DecodePixelWidth = 60;
                     vorschau.UriSource = new Uri(imageSource, UriKind.RelativeOrAbsolute);
@@ -43,7 +43,7 @@ namespace ImageResizer
         public bool ShowPreviewImage { get; set; }
 
         /// <summary>
-        /// Dateiname ohne Ordner; Imageslider.Rename stellt ihn bei leerem Namen wieder her.
+        /// File name without folder; Imageslider.Rename restores it when the new name is empty.
         /// </summary>
         public string OriginalName { get; private set; }
 

@@ -14,13 +14,13 @@ using ImageResizer.Collagen;
 namespace ImageResizer
 {
     /// <summary>
-    /// Interaktionslogik für MainWindow.xaml: hält Bildleiste, Zuschnitt mit Beschriftung, Filter,
-    /// Größenanzeige und Collage und erzeugt die Ausgabebilder.
+    /// Interaktionslogik für MainWindow.xaml: holds the image strip, the crop with captions, the
+    /// filters, the size display and the collage, and writes the output images.
     /// </summary>
     public partial class MainWindow : Window
     {
         /// <summary>
-        /// Kacheln je Collage-Layout in der 680 x 480 großen Fläche: Links, Oben, Breite, Höhe.
+        /// Tiles of each collage layout on the 680 x 480 area: left, top, width, height.
         /// </summary>
         private static readonly Dictionary<string, Rect[]> Layouts = new Dictionary<string, Rect[]>
         {
@@ -30,25 +30,25 @@ namespace ImageResizer
         };
 
         /// <summary>
-        /// Pfade der Bildleiste in ihrer Reihenfolge.
+        /// Paths of the image strip in their order.
         /// </summary>
         private List<string> Bilder = new List<string>();
 
         private CollagenFunk Collage;
 
         /// <summary>
-        /// Normalerweise wahr; Aufrufer schalten eines um ein einzelnes SinglePreview ab.
+        /// Normally true; callers switch one off around a single SinglePreview.
         /// </summary>
         public bool Show_Beschriftung { get; set; }
         public bool Show_Filters { get; set; }
 
         /// <summary>
-        /// Das letzte Ergebnis von SinglePreview in Ausgabeauflösung.
+        /// The last result of SinglePreview, at output resolution.
         /// </summary>
         public BitmapImage AktivePreviewImage { get; private set; }
 
         /// <summary>
-        /// Pixelgröße der Datei, die SinglePreview zuletzt geladen hat.
+        /// Pixel size of the file SinglePreview loaded last.
         /// </summary>
         private System.Windows.Size Original_Größe;
 
@@ -99,7 +99,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Ein Klick auf einen Eintrag erreicht die Leiste, nachdem sie ihn aktiviert hat.
+        /// A click on an entry reaches the strip after the strip has activated it.
         /// </summary>
         private void Slider_MouseDown(object sender, MouseButtonEventArgs e)
         {
@@ -141,8 +141,8 @@ namespace ImageResizer
         #region Ausgabe
 
         /// <summary>
-        /// Lädt path und baut das Ausgabebild: im Schneidemodus zugeschnitten, mit Filtern und
-        /// Beschriftung, soweit eingeschaltet. window zeigt es im PreviewWindow.
+        /// Loads path and builds the output image: cropped in cut mode, with filters and captions
+        /// where switched on. window shows it in the PreviewWindow.
         /// </summary>
         public void SinglePreview(string path, bool window)
         {
@@ -163,7 +163,7 @@ namespace ImageResizer
                     bild.PixelHeight * (100 - Cut.Oben - Cut.Unten) / 100)));
             }
 
-            // Gleiche Reihenfolge wie ColorSetting_Grid.SetPreview; 1.0 lässt das Bild unverändert.
+            // Same order as ColorSetting_Grid.SetPreview; 1.0 leaves the image unchanged.
             if (Show_Filters)
             {
                 if (GetFilter.Brightness_Value != 1.0f) ergebnis = GetFilter.GetFilterImage(GetFilter.Brightness(), ergebnis.PixelWidth, ergebnis.PixelHeight, ergebnis);
@@ -218,8 +218,8 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Wandelt jeden Pfad wie SinglePreview um. Mit CutImages.CLipBoard kommt das Bild in die
-        /// Zwischenablage, sonst in den gewählten Ordner, mit Bericht über alte und neue Größen.
+        /// Converts each path as SinglePreview does. With CutImages.CLipBoard the image goes to the
+        /// clipboard, otherwise into the chosen folder, with a log of old and new sizes.
         /// </summary>
         public void ConvertToImage(List<string> paths)
         {
@@ -247,7 +247,7 @@ namespace ImageResizer
                 Bericht.Original_SizeMB = (new FileInfo(path).Length / 1024).ToString();
 
                 string ziel = System.IO.Path.Combine(ordner.SelectedPath, Neuer_Name(path));
-                // Gleiches Format wie die Quelldatei.
+                // Same format as the source file.
                 BitmapEncoder encoder = BitmapEncoder.Create(BitmapDecoder.Create(new Uri(path), BitmapCreateOptions.None, BitmapCacheOption.OnLoad).CodecInfo.ContainerFormat);
                 encoder.Frames.Add(BitmapFrame.Create(AktivePreviewImage));
                 using (FileStream datei = File.Create(ziel))
@@ -265,7 +265,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Der Name aus der Bildleiste: nach Rename der neue Name mit der alten Endung.
+        /// The name from the image strip: after Rename, the new name with the old extension.
         /// </summary>
         private string Neuer_Name(string path)
         {
@@ -309,7 +309,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Baut die Kacheln des gewählten Layouts neu und füllt sie mit den Bildern der Leiste.
+        /// Rebuilds the tiles of the chosen layout and fills them with the strip's images.
         /// </summary>
         private void Collage_Laden()
         {
@@ -359,7 +359,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Erreicht die Fläche, nachdem eine Kachel ein Bild gesetzt oder gelöscht hat.
+        /// Reaches the area after a tile has set or removed an image.
         /// </summary>
         private void Collage_Grid_MouseDown(object sender, MouseButtonEventArgs e)
         {

@@ -6,9 +6,9 @@ using System.Windows.Input;
 namespace ImageResizer
 {
     /// <summary>
-    /// Interaktionslogik für MoveSizeControl.xaml: der ziehbare Zuschnittrahmen. Die Abstände zum
-    /// Rand sind Pixel; gezogen wird die dem Klick nächste Kante, innen fern aller Kanten der ganze
-    /// Rahmen.
+    /// Interaktionslogik für MoveSizeControl.xaml: the draggable crop frame. The distances to the
+    /// edges are pixels; a drag moves the edge nearest the click, or the whole frame when the click
+    /// is inside and far from every edge.
     /// </summary>
     public partial class MoveSizeControl : UserControl
     {
@@ -22,7 +22,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Wahr, solange der Rahmen mit gedrückter Maus gezogen wird.
+        /// True while the frame is dragged with the mouse button down.
         /// </summary>
         public bool is_Move { get; private set; }
 
@@ -92,7 +92,7 @@ namespace ImageResizer
         {
             Letzter_Punkt = e.GetPosition(this);
 
-            // Abstand des Klicks zu jeder Kante des Rahmens; die nächste wird gezogen.
+            // Distance of the click to each edge of the frame; the nearest one is dragged.
             double links = Math.Abs(Letzter_Punkt.X - Links);
             double rechts = Math.Abs(ActualWidth - Rechts - Letzter_Punkt.X);
             double oben = Math.Abs(Letzter_Punkt.Y - Oben);
@@ -104,7 +104,7 @@ namespace ImageResizer
             else if (nächste == oben) Aktive_Kante = Kante.Oben;
             else Aktive_Kante = Kante.Unten;
 
-            // Mehr als 20 Pixel innerhalb aller Kanten verschiebt den ganzen Rahmen.
+            // More than 20 pixels inside every edge moves the whole frame.
             bool innen = Letzter_Punkt.X > Links && Letzter_Punkt.X < ActualWidth - Rechts
                 && Letzter_Punkt.Y > Oben && Letzter_Punkt.Y < ActualHeight - Unten;
             if (nächste > 20 && innen)
@@ -118,7 +118,7 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Läuft vor den MouseMove-Handlern, so dass CutImages die neuen Abstände liest.
+        /// Runs before the MouseMove handlers, so CutImages reads the new distances.
         /// </summary>
         protected override void OnMouseMove(MouseEventArgs e)
         {
@@ -128,7 +128,7 @@ namespace ImageResizer
                 int breite = (int)ActualWidth;
                 int höhe = (int)ActualHeight;
 
-                // Die Gegenseite begrenzt jede Kante, so dass der Rahmen nie negativ breit wird.
+                // The opposite side limits each edge, so the frame never gets a negative width.
                 switch (Aktive_Kante)
                 {
                     case Kante.Links:

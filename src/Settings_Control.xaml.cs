@@ -10,7 +10,7 @@ namespace ImageResizer
     public partial class Settings_Control : UserControl
     {
         /// <summary>
-        /// Faktor von 0 bis 2; 1.0 lässt das Bild unverändert.
+        /// Factor from 0 to 2; 1.0 leaves the image unchanged.
         /// </summary>
         private double Wert;
 
@@ -33,8 +33,8 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Ein Klick setzt den Wert nach der Klickposition, links 0, Mitte 1, rechts 2. Das läuft
-        /// vor den MouseDown-Handlern, so dass ColorSetting_Grid schon den neuen Wert liest.
+        /// A click sets the value from the click position: left 0, middle 1, right 2. This runs
+        /// before the MouseDown handlers, so ColorSetting_Grid already reads the new value.
         /// </summary>
         protected override void OnMouseDown(MouseButtonEventArgs e)
         {
