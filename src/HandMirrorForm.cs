@@ -143,7 +143,17 @@ namespace ImageResizer
         private void ProcessDirectory(string source)
         {
             System.Diagnostics.Trace.WriteLine(string.Format("Processing Directory {0}", source));
-            string[] directories = Directory.GetDirectories(source);
+            string[] directories;
+            try
+            {
+                directories = Directory.GetDirectories(source);
+            }
+            catch (Exception e)
+            {
+                // An unreadable folder is reported and skipped; the scan goes on with the others.
+                directoryScanWorker.ReportProgress(0, e);
+                return;
+            }
             directoryScanWorker.ReportProgress(0, directories);
             foreach (string dir in directories)
             {
@@ -184,6 +194,10 @@ namespace ImageResizer
                 AddDirectories(dirs);
                 scanLabel.Text = string.Format(Strings.Found0DirectoriesStillScanning, m_totalDirectories);
             }
+            else if (e.UserState is Exception)
+            {
+                ShowMessageBox(((Exception)e.UserState).Message, MessageBoxIcon.Hand, MessageBoxButtons.OK);
+            }
         }
 
         private void directoryScanWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
@@ -208,7 +222,17 @@ namespace ImageResizer
             foreach (string dir in dirs)
             {
                 System.Diagnostics.Trace.WriteLine(string.Format("Processing files directory: {0}", dir));
-                string[] files = Directory.GetFiles(dir, "*.jpg");
+                string[] files;
+                try
+                {
+                    files = Directory.GetFiles(dir, "*.jpg");
+                }
+                catch (Exception)
+                {
+                    // The directory scan has already reported this unreadable folder; it counts as
+                    // scanned with no files.
+                    files = new string[0];
+                }
                 foreach (string file in files)
                 {
                     string filename = Path.GetFileName(file);
@@ -277,7 +301,7 @@ namespace ImageResizer
             // Interlocked and Invoke are used because this handler is written to run off the UI
             // thread.
             int newCount = Interlocked.Increment(ref m_processedFiles);
-            if (m_doneScanningFiles && (m_processedFiles % 10 == 0))
+            if (m_doneScanningFiles && (newCount % 10 == 0))
             {
                 this.Invoke(new MethodInvoker(() =>
                 {
