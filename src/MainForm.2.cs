@@ -36,17 +36,18 @@ namespace ImageResizer {
 				if (File.Exists(fileName)) {
 					try {
 						//Load the image since the initialization of commandline
-						Image src = Image.FromFile(fileName);
-						Size targetSize = new Size();
-						targetSize.Width = maxWidth;
-						//Calculate the target height maintaining aspect ratio
-						targetSize.Height = (src.Height * maxWidth) / src.Width;
-						if (imageLoaderTask.CancellationPending) return;
+						using (Image src = Image.FromFile(fileName)) {
+							Size targetSize = new Size();
+							targetSize.Width = maxWidth;
+							//Calculate the target height maintaining aspect ratio
+							targetSize.Height = (src.Height * maxWidth) / src.Width;
+							if (imageLoaderTask.CancellationPending) return;
 
-						//Resize a temp image to the specified size
-						Image img = new Bitmap(src, targetSize);
-						//Raise the progress event to update the image
-						imageLoaderTask.ReportProgress(0, img);
+							//Resize a temp image to the specified size
+							Image img = new Bitmap(src, targetSize);
+							//Raise the progress event to update the image
+							imageLoaderTask.ReportProgress(0, img);
+						}
 					} catch {
 					}
 				}
@@ -154,12 +155,13 @@ namespace ImageResizer {
 
 					//Resize the image
 					try {
-						Image src = Image.FromFile(sourceFileName);
-						Image target = Utils.ResizeImage(src, m_targetSize);
-						// The Resized folder may not exist yet; creating an existing folder does
-						// nothing.
-						Directory.CreateDirectory(dirName);
-						Utils.SaveClosestPossibleImage(targetPath, target, src, m_jpgOptions);
+						using (Image src = Image.FromFile(sourceFileName))
+						using (Image target = Utils.ResizeImage(src, m_targetSize)) {
+							// The Resized folder may not exist yet; creating an existing folder does
+							// nothing.
+							Directory.CreateDirectory(dirName);
+							Utils.SaveClosestPossibleImage(targetPath, target, src, m_jpgOptions);
+						}
 					} catch {
 						// Any failure while loading, resizing or saving records the file and moves
 						// on to the next one.
