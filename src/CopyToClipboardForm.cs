@@ -149,6 +149,7 @@ namespace ImageResizer
             if (this.CommandLine.Size != null && this.CommandLine.Size != 0)
             {
                 resized = Utils.ResizeImage(original, this.CommandLine.Size.Value);
+                original.Dispose();
             }
 
             this.m_image = resized;
