@@ -222,10 +222,11 @@ public sealed partial class BatchProgressForm: Form {
             this.Invoke(new UiCallback(CloseForm));
         } catch (ThreadAbortException) {
             throw;
-        } catch (Exception) {
-            // Any other error ends the batch by closing the form. A failing Invoke, for example on
-            // an already closed form, is ignored.
+        } catch (Exception exception) {
+            // Any other error, such as a failed write, is shown and ends the batch by closing the
+            // form. A failing Invoke, for example on an already closed form, is ignored.
             try {
+                this.Invoke(new UiCallback(() => MessageBox.Show(this, exception.Message, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Hand)));
                 this.Invoke(new UiCallback(CloseForm));
             } catch (Exception) {
             }
@@ -260,6 +261,7 @@ public sealed partial class BatchProgressForm: Form {
                 text = Regex.Replace(text, StringDecoder.Decode(-282972529), StringDecoder.Decode(-282972483));
             }
         }
+        graphics.Dispose();
         return text;
     }
 

@@ -105,6 +105,22 @@ namespace GlobalForms.Tests
         }
 
         [Fact]
+        public void FailedWriteIsShownAndEndsTheBatch()
+        {
+            UiThread.Run(() =>
+            {
+                using (var closer = new MessageBoxCloser(messageCaption, DialogResult.OK))
+                {
+                    // The output folder's parent does not exist, so the first write fails.
+                    new BatchProgressForm(new List<string> { Image("a.png", Color.Red), Image("b.png", Color.Blue) }, Path.Combine(dir, "missing", "out"), new BatchOptions { width = 8, height = 8 }).Run();
+                    Assert.Equal(1, closer.Count);
+                }
+
+                Assert.Equal(1, RetryPolicy.ProcessedCount);
+            });
+        }
+
+        [Fact]
         public void OverwriteQuestionYesOverwritesNoSkipsAndCancelEndsTheBatch()
         {
             UiThread.Run(() =>
