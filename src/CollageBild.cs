@@ -25,10 +25,11 @@ namespace ImageResizer
             CroppedBitmap cropped = new CroppedBitmap(Image, new Int32Rect(Pos_Links, Pos_Oben, BreiteVorher, Höhevorher));
             MemoryStream stream = new MemoryStream();
 
-            stream.Position = 0;
             PngBitmapEncoder e = new PngBitmapEncoder();
             e.Frames.Add(BitmapFrame.Create(cropped));
             e.Save(stream);
+            // Back to the start after writing, so the image below is read from the first byte.
+            stream.Position = 0;
 
 
             BitmapImage gIm = new BitmapImage();

@@ -294,6 +294,8 @@ namespace ImageResizer
 
             MemoryStream stream = new MemoryStream();
             e.Save(stream);
+            // Saving leaves the stream at its end; the decoder reads from the current position.
+            stream.Position = 0;
 
             BitmapImage gIm = new BitmapImage();
             gIm.BeginInit();
