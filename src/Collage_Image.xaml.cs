@@ -433,6 +433,7 @@ namespace ImageResizer
             pngInput.Frames.Add(BitmapFrame.Create(targetBitmap));
             MemoryStream memoryStream = new MemoryStream();
             pngInput.Save(memoryStream);
+            memoryStream.Position = 0;
 
             BitmapImage bitmap = new BitmapImage();
             bitmap.BeginInit();

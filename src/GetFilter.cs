@@ -242,6 +242,7 @@ namespace ImageResizer
             BitmapEncoder encoder = new BmpBitmapEncoder();
             encoder.Frames.Add(BitmapFrame.Create(image));
             encoder.Save(memStream);
+            memStream.Position = 0;
 
             // MetaImage to Bitmap
             System.Drawing.Bitmap origImage = new System.Drawing.Bitmap(memStream);
@@ -290,6 +291,7 @@ namespace ImageResizer
             // Convert Systen.Drawing.Bitmap to BitmapImage
             System.IO.MemoryStream contextMemoryStream = new System.IO.MemoryStream();
             image_bitmap.Save(contextMemoryStream, System.Drawing.Imaging.ImageFormat.Png);
+            contextMemoryStream.Position = 0;
 
             BitmapImage newImage = new BitmapImage();
             newImage.BeginInit();
@@ -316,6 +318,7 @@ namespace ImageResizer
             BitmapEncoder encoder = new PngBitmapEncoder();
             encoder.Frames.Add(BitmapFrame.Create(origImage));
             encoder.Save(memStream);
+            memStream.Position = 0;
             
             // MetaImage to Bitmap, copied into 32 bits: Graphics cannot draw on an indexed (palette)
             // bitmap, as a GIF or an 8-bit PNG decodes.
@@ -336,6 +339,7 @@ namespace ImageResizer
             System.IO.MemoryStream contextMemoryStream = new System.IO.MemoryStream();
             memStream.Close();
             origImage_bitmap.Save(contextMemoryStream, ImageFormat.Png);
+            contextMemoryStream.Position = 0;
             encoder = null;
             origImage_bitmap.Dispose();
             origImage_bitmap = null;
