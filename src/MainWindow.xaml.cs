@@ -202,6 +202,7 @@ namespace ImageResizer
             encoder.Frames.Add(BitmapFrame.Create(quelle));
             MemoryStream stream = new MemoryStream();
             encoder.Save(stream);
+            stream.Position = 0;
 
             BitmapImage bild = new BitmapImage();
             bild.BeginInit();
