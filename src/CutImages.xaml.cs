@@ -401,11 +401,9 @@ namespace ImageResizer
             // Any failure to read or decode is swallowed, and the previous background stays.
             try
             {
-                // The fit uses the grid's current rendered size. After an earlier image, that is
-                // the earlier image's fitted size, not 485 x 310.
-                System.Windows.Size gridSize = Grid_BG.RenderSize;
-                double widthSize = gridSize.Width;
-                double heightSize = Grid_BG.RenderSize.Height;
+                // Fits into the full 485 x 310 box, not the size an earlier image left the grid at.
+                double widthSize = 485;
+                double heightSize = 310;
 
                 // Set before loading, so it keeps this path even if loading below fails.
                 AktivePreviewImage = path;
@@ -459,7 +457,7 @@ namespace ImageResizer
             try
             {
                 #region Bild Ausschnitt für Anzeige errechnen
-                // Unlike SetImage, always fits into the fixed 485 x 310 box.
+                // Like SetImage, always fits into the fixed 485 x 310 box.
                 double widthSize = 485;
                 double heightSize = 310;
 
