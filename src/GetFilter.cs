@@ -35,8 +35,8 @@ namespace ImageResizer
             ImageAttributes imageAttributes = new ImageAttributes();
 
             // GDI+ multiplies row vector (R,G,B,A,1) by this matrix; the last row adds offsets, so
-            // green and blue become 1 minus the value while red is kept.
-            float[][] array = { new float[] { 1, 0, 0, 0, 0 }, //red
+            // red, green and blue each become 1 minus the value.
+            float[][] array = { new float[] { -1, 0, 0, 0, 0 }, //red
                               new float[] { 0, -1, 0, 0, 0 }, //green
                               new float[] { 0, 0, -1, 0, 0 }, //blue
                               new float[] { 0, 0, 0, 1, 0 }, //alpha
