@@ -76,9 +76,9 @@ namespace ImageResizer
 
         void Collage_Image_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            // The position is taken relative to this control, and the toggle happens only when it
-            // hits Rect_image.
-            HitTestResult result = VisualTreeHelper.HitTest(Rect_image, e.GetPosition(this));
+            // The position is taken relative to Rect_image, in whose coordinates the hit test
+            // runs, and the toggle happens only when it hits Rect_image.
+            HitTestResult result = VisualTreeHelper.HitTest(Rect_image, e.GetPosition(Rect_image));
             if (result != null)
             {
                 IsAktivated = !IsAktivated;
@@ -282,8 +282,8 @@ namespace ImageResizer
             {
                 #region Berechne Größe
 
-                // This GDI+ bitmap is only read for its pixel size and is disposed once the WPF
-                // bitmap is built.
+                // This GDI+ bitmap is only read for its pixel size and is disposed as soon as that
+                // is read.
                 System.Drawing.Bitmap tmp = new System.Drawing.Bitmap(path);
 
                 // Only the longer side's factor is used. For 1280x720, w = 0.5 and h ≈ 0.667;
@@ -295,6 +295,7 @@ namespace ImageResizer
 
                 double x =tmp.Width * ges_h;
                 double y =tmp.Height * ges_h;
+                tmp.Dispose();
                 #endregion
 
                 BitmapImage bitmap = new BitmapImage();
@@ -315,12 +316,12 @@ namespace ImageResizer
 
                 lbl_Beschriftung.Content = Path.GetFileName(AktiveImage.ImageUrl);
 
-                tmp.Dispose();
                 bitmap = null;
                 tmp = null;
             }
-            catch (Exception)
+            catch (Exception ee)
             {
+                MessageBox.Show(ee.Message.ToString());
             }
         }
 
