@@ -292,6 +292,8 @@ namespace ImageResizer
             System.IO.MemoryStream contextMemoryStream = new System.IO.MemoryStream();
             image_bitmap.Save(contextMemoryStream, System.Drawing.Imaging.ImageFormat.Png);
             contextMemoryStream.Position = 0;
+            image_bitmap.Dispose();
+            origImage.Dispose();
 
             BitmapImage newImage = new BitmapImage();
             newImage.BeginInit();
