@@ -398,18 +398,15 @@ namespace ImageResizer
         #region Bild Anzeige
         public void SetImage(string path)
         {            
-            // Any failure to read or decode is swallowed, and the previous background stays.
+            // Any failure to read or decode is swallowed; the previous background and path stay.
             try
             {
                 // Fits into the full 485 x 310 box, not the size an earlier image left the grid at.
                 double widthSize = 485;
                 double heightSize = 310;
 
-                // Set before loading, so it keeps this path even if loading below fails.
-                AktivePreviewImage = path;
-
                 // Opened only to read the pixel size. GDI+ holds the file open until the bitmap is
-                // disposed.
+                // disposed, which is done as soon as the size is read.
                 System.Drawing.Bitmap bitmap = new System.Drawing.Bitmap(path);
 
                 #region Bild zuschnitt
@@ -422,6 +419,7 @@ namespace ImageResizer
 
                 widthSize = bitmap.Width * scale;
                 heightSize = bitmap.Height * scale;
+                bitmap.Dispose();
 
                 var image = new BitmapImage();
                 image.BeginInit();
@@ -440,8 +438,8 @@ namespace ImageResizer
                 Grid_BG.Width = widthSize;
                 Grid_BG.Height = heightSize;
                 Grid_BG.Background = brush;
-
-                bitmap.Dispose();
+                // Set only once the image has loaded, so a failed file does not become active.
+                AktivePreviewImage = path;
 
                 image = null;
                 bitmap = null;
@@ -594,8 +592,7 @@ namespace ImageResizer
 
         private void BTN_CUT_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            if (AktivePreviewImage == string.Empty) return;
-            // Null passes this check, but Zuschneiden returns on null before acting.
+            if (AktivePreviewImage == string.Empty || AktivePreviewImage == null) return;
             Cutt = !Cutt;
             Zuschneiden(Cutt);
         }
