@@ -91,8 +91,8 @@ class ImageResizer
             // including INFO, with the usage text.
             long _thQuality = System.Convert.ToInt64(thQuality);
 
-            // INFO failures are swallowed here. They print no usage and write nothing to the error
-            // log.
+            // INFO failures go on to the outer catch, which prints usage and appends the message to
+            // the error log.
             try
             {
                 // Actions are matched case-insensitively. An action matching none of INFO, PREVIEW
@@ -116,7 +116,7 @@ class ImageResizer
             }
             catch
             {
-
+                throw;
             }
             if (strAction.ToUpper() == "PREVIEW")
             {
@@ -144,6 +144,7 @@ class ImageResizer
 
 
                 img = new Bitmap(_image, targetWidth, targetHeight);
+                _image.Dispose();
                 img2 = img;
                 newBitmap = null;
                 System.IO.Stream imageStreamSource = new System.IO.MemoryStream();
@@ -166,12 +167,15 @@ class ImageResizer
                 EncoderParameters p = new EncoderParameters(1);
                 p.Param[0] = myEncParam;
 
-                // Encodes into memory with the chosen codec and quality, then reloads it. The file
-                // written at _OutputPath therefore carries the pixels produced by that quality
-                // setting.
+                // Encodes into memory with the chosen codec and quality, then reloads it, which
+                // throws if the encoding does not read back. Those bytes are written to _OutputPath
+                // as they are, so the file keeps the chosen quality and is compressed once.
                 img2.Save(imageStreamSource, codec, p);
                 newBitmap = new Bitmap(imageStreamSource);
-                newBitmap.Save(_OutputPath);
+                File.WriteAllBytes(_OutputPath, ((MemoryStream)imageStreamSource).ToArray());
+                newBitmap.Dispose();
+                img2.Dispose();
+                imageStreamSource.Dispose();
 
             }
             if (strAction.ToUpper() == "PRINT")
@@ -198,6 +202,7 @@ class ImageResizer
 
 
                 img = new Bitmap(_image, targetWidth, targetHeight);
+                _image.Dispose();
                 img2 = img;
                 newBitmap = null;
                 System.IO.Stream imageStreamSource = new System.IO.MemoryStream();
@@ -217,7 +222,10 @@ class ImageResizer
 
                 img2.Save(imageStreamSource, codec, p);
                 newBitmap = new Bitmap(imageStreamSource);
-                newBitmap.Save(_OutputPath);
+                File.WriteAllBytes(_OutputPath, ((MemoryStream)imageStreamSource).ToArray());
+                newBitmap.Dispose();
+                img2.Dispose();
+                imageStreamSource.Dispose();
 
             }
         }

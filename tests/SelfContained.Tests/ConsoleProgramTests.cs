@@ -96,6 +96,24 @@ namespace SelfContained.Tests
         }
 
         [Theory]
+        [InlineData("PREVIEW")]
+        [InlineData("PRINT")]
+        public void PreviewAndPrint_WriteAJpegEncodedOnceAtTheChosenQuality(string action)
+        {
+            string input = Path.Combine(dir, "in.jpg"), output = Path.Combine(dir, "out.jpg");
+            using (var bitmap = new Bitmap(40, 30))
+                bitmap.Save(input, ImageFormat.Jpeg);
+            var expected = new MemoryStream();
+            var quality = new EncoderParameters(1);
+            quality.Param[0] = new EncoderParameter(Encoder.Quality, 100L);
+            using (var image = System.Drawing.Image.FromFile(input))
+            using (var copy = new Bitmap(image, 40, 30))
+                copy.Save(expected, ImageCodecInfo.GetImageEncoders().First(c => c.MimeType == "image/jpeg"), quality);
+            Run(input, output, Path.Combine(dir, "info.txt"), "600", "100", action);
+            Assert.Equal(expected.ToArray(), File.ReadAllBytes(output));
+        }
+
+        [Theory]
         [InlineData("in.png", null, "Index was outside the bounds of the array.")] // no output path given
         [InlineData("in.tif", "100", "MIME_TIF")]                                   // a format the program does not write
         [InlineData("in.png", "high", "Input string was not in a correct format.")] // a non-numeric quality
