@@ -615,6 +615,7 @@ namespace ImageResizer
 				
 				odLabel = CleanupDirName(odLabel, G, F, InputDirectoryLabel.Size);
 				idLabel = CleanupDirName(idLabel, G, F, OutputDirectoryLabel.Size);
+				G.Dispose();
 				InputDirectoryLabel.Text = odLabel;
 				OutputDirectoryLabel.Text = idLabel;
 				LoadFiles(false);
@@ -676,6 +677,7 @@ namespace ImageResizer
 			// Columns hold each item's check box and the longest name, so multi-column layout does
 			// not clip names.
 			InputFilesListBox.ColumnWidth = maxWidth + CheckBoxRenderer.GetGlyphSize(G, CheckBoxState.UncheckedNormal).Width;
+			G.Dispose();
 			EditSelectHelper(true);
 		}
 		
@@ -874,6 +876,9 @@ namespace ImageResizer
 			G.FillRectangle(B, 0, 0, CurrentPictureBox.Width, CurrentPictureBox.Height);
 
 			G.DrawImage (thumb, 0, 0, (int)(thumb.Width * scale), (int)(thumb.Height * scale));
+			B.Dispose();
+			G.Dispose();
+			thumb.Dispose();
 
 
 
@@ -979,14 +984,14 @@ namespace ImageResizer
 				NewX = Math.Max(NewX, 1);
 				NewY = Math.Max(NewY, 1);
 
-				Bitmap OutputBitmap = new Bitmap (NewX, NewY);
-				Graphics outputG = Graphics.FromImage (OutputBitmap);
-				outputG.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.Bicubic;
-				outputG.DrawImage (InputBitmap, 0, 0, NewX, NewY);
-				OutputBitmap.Save(OutputPath, GetFormatFromFilename(OutputPath));
-
-				outputG.Dispose();
-				OutputBitmap.Dispose();
+				using (InputBitmap)
+				using (Bitmap OutputBitmap = new Bitmap (NewX, NewY))
+				using (Graphics outputG = Graphics.FromImage (OutputBitmap))
+				{
+					outputG.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.Bicubic;
+					outputG.DrawImage (InputBitmap, 0, 0, NewX, NewY);
+					OutputBitmap.Save(OutputPath, GetFormatFromFilename(OutputPath));
+				}
 
 				return true;
 			}
