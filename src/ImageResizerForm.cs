@@ -784,6 +784,7 @@ namespace ImageResizer
 			FileSetOutputDir.Enabled = false;
 			EditSelectAll.Enabled = false;
 			EditSelectNone.Enabled = false;
+			EditShowUnprocessedFiles.Enabled = EditShowAllFiles.Enabled = false;
 
 			// step 3: Create worker thread
 			try
@@ -926,6 +927,7 @@ namespace ImageResizer
 			FileSetOutputDir.Enabled = true;
 			EditSelectAll.Enabled = true;
 			EditSelectNone.Enabled = true;
+			EditShowUnprocessedFiles.Enabled = EditShowAllFiles.Enabled = true;
 		}
 
 		/// <summary>

@@ -144,6 +144,18 @@ namespace SelfContained.Tests
         }
 
         [Fact]
+        public void Resize_LocksShowUnprocessedAndShowAllFilesUntilItIsDone()
+        {
+            Choose("FileSetInputDir", dir);
+            MenuItem unprocessed = Get<MenuItem>("EditShowUnprocessedFiles"), all = Get<MenuItem>("EditShowAllFiles");
+            bool locked = true;
+            form.OnFilenameChangeEvent += (s, e) => locked &= !unprocessed.Enabled && !all.Enabled;
+            Resize();
+            Assert.True(locked);
+            Assert.True(unprocessed.Enabled && all.Enabled);
+        }
+
+        [Fact]
         public void Resize_SkipsAnExistingOutputFileUnlessOverwriteIsChecked()
         {
             Choose("FileSetInputDir", dir);
