@@ -768,7 +768,17 @@ namespace ImageResizer
 			// OutputDir is filled by now, because the button is enabled only in
 			// FileSetInputDir_Click after OutputDir has been set.
 			if (!di.Exists)
-				di.Create();
+			{
+				try
+				{
+					di.Create();
+				}
+				catch (Exception ex)
+				{
+					MessageBox.Show ("Error: could not create the output directory\n" + ex.Message, "Resize Error");
+					return;
+				}
+			}
 			
 			// step 2: set up the system to work
 			ResizeProgressBar.Minimum = 0;
