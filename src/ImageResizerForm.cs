@@ -794,7 +794,8 @@ namespace ImageResizer
 			FileSetOutputDir.Enabled = false;
 			EditSelectAll.Enabled = false;
 			EditSelectNone.Enabled = false;
-			EditShowUnprocessedFiles.Enabled = EditShowAllFiles.Enabled = false;
+			EditShowUnprocessedFiles.Enabled = false;
+			EditShowAllFiles.Enabled = false;
 
 			// step 3: Create worker thread
 			try
@@ -937,7 +938,8 @@ namespace ImageResizer
 			FileSetOutputDir.Enabled = true;
 			EditSelectAll.Enabled = true;
 			EditSelectNone.Enabled = true;
-			EditShowUnprocessedFiles.Enabled = EditShowAllFiles.Enabled = true;
+			EditShowUnprocessedFiles.Enabled = true;
+			EditShowAllFiles.Enabled = true;
 		}
 
 		/// <summary>
