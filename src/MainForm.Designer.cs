@@ -30,7 +30,7 @@ namespace ImageResizer {
 			this.optionsPanel = new System.Windows.Forms.Panel();
 			this.overwriteCheckbox = new System.Windows.Forms.CheckBox();
 			this.groupBox1 = new System.Windows.Forms.GroupBox();
-			this.browseLocationButtoin = new System.Windows.Forms.Button();
+			this.browseLocationButton = new System.Windows.Forms.Button();
 			this.customLocationTextBox = new System.Windows.Forms.TextBox();
 			this.customLocationRadio = new System.Windows.Forms.RadioButton();
 			this.overwriteOriginalRadio = new System.Windows.Forms.RadioButton();
@@ -111,7 +111,7 @@ namespace ImageResizer {
 			// 
 			// groupBox1
 			// 
-			this.groupBox1.Controls.Add( this.browseLocationButtoin );
+			this.groupBox1.Controls.Add( this.browseLocationButton );
 			this.groupBox1.Controls.Add( this.customLocationTextBox );
 			this.groupBox1.Controls.Add( this.customLocationRadio );
 			this.groupBox1.Controls.Add( this.overwriteOriginalRadio );
@@ -125,16 +125,16 @@ namespace ImageResizer {
 			this.groupBox1.TabStop = false;
 			this.groupBox1.Text = "Target Options";
 			// 
-			// browseLocationButtoin
+			// browseLocationButton
 			// 
-			this.browseLocationButtoin.Location = new System.Drawing.Point( 381, 85 );
-			this.browseLocationButtoin.Name = "browseLocationButtoin";
-			this.browseLocationButtoin.Size = new System.Drawing.Size( 75, 23 );
-			this.sizeExtender.SetSuppliedSize( this.browseLocationButtoin, 0 );
-			this.browseLocationButtoin.TabIndex = 5;
-			this.browseLocationButtoin.Text = "Browse";
-			this.browseLocationButtoin.UseVisualStyleBackColor = true;
-			this.browseLocationButtoin.Click += new System.EventHandler( this.browseLocationButtoin_Click );
+			this.browseLocationButton.Location = new System.Drawing.Point( 381, 85 );
+			this.browseLocationButton.Name = "browseLocationButton";
+			this.browseLocationButton.Size = new System.Drawing.Size( 75, 23 );
+			this.sizeExtender.SetSuppliedSize( this.browseLocationButton, 0 );
+			this.browseLocationButton.TabIndex = 5;
+			this.browseLocationButton.Text = "Browse";
+			this.browseLocationButton.UseVisualStyleBackColor = true;
+			this.browseLocationButton.Click += new System.EventHandler( this.browseLocationButton_Click );
 			// 
 			// customLocationTextBox
 			// 
@@ -426,7 +426,7 @@ namespace ImageResizer {
 		private System.Windows.Forms.TextBox customSizeTextBox;
 		private System.Windows.Forms.RadioButton customRadio;
 		private SizeExtender sizeExtender;
-		private System.Windows.Forms.Button browseLocationButtoin;
+		private System.Windows.Forms.Button browseLocationButton;
 		private System.Windows.Forms.TextBox customLocationTextBox;
 		private System.Windows.Forms.RadioButton customLocationRadio;
 		private System.Windows.Forms.FolderBrowserDialog folderBrowserDialog;

@@ -270,7 +270,7 @@ namespace ImageResizer {
 			return sb.ToString();
 		}
 
-		private void browseLocationButtoin_Click(object sender, EventArgs e) {
+		private void browseLocationButton_Click(object sender, EventArgs e) {
 			DialogResult r = folderBrowserDialog.ShowDialog(this);
 			if (r != DialogResult.OK) return;
 			customLocationTextBox.Text = folderBrowserDialog.SelectedPath;
