@@ -62,10 +62,10 @@ namespace ImageResizer {
 							}
 							else
 							{
-								Version currentVersion = new Version(info.V1.Version);
+								Version latestVersion = new Version(info.V1.Version);
 								System.Reflection.Assembly assembly = System.Reflection.Assembly.GetExecutingAssembly();
 								Version thisVersion = assembly.GetName().Version;
-								if (currentVersion > thisVersion)
+								if (latestVersion > thisVersion)
 								{
 									string title = string.Format("New version available ({0})", info.V1.Version);
 									string body = string.Format("{0}\r\n\r\nDo you want to download the new version?\r\n(Press 'Cancel' to stop checking for new versions)", info.V1.Message);
