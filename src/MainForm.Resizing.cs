@@ -239,8 +239,7 @@ namespace ImageResizer {
 		}
 
 		private void CustomSize_CheckedChanged(object sender, EventArgs e) {
-			TextBox c = customSizeTextBox;
-			c.Enabled = customRadio.Checked;
+			customSizeTextBox.Enabled = customRadio.Checked;
 		}
 
 		private void NumericTextBox_KeyPress(object sender, KeyPressEventArgs e) {
