@@ -243,8 +243,8 @@ namespace ImageResizer {
 		}
 
 		private void NumericTextBox_KeyPress(object sender, KeyPressEventArgs e) {
-			// 8 is Backspace, kept so typed digits can be erased.
-			if (!char.IsDigit(e.KeyChar) && e.KeyChar != 8)
+			// Backspace is kept so typed digits can be erased.
+			if (!char.IsDigit(e.KeyChar) && e.KeyChar != (char)Keys.Back)
 				e.Handled = true;
 		}
 
