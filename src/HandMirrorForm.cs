@@ -33,7 +33,6 @@ namespace ImageResizer
 
         private void InitState()
         {
-            m_directoriesProcessed = 0;
             m_totalDirectories = 0;
             m_directoriesProcessed = 0;
             m_doneScanningDirectories = false;
