@@ -13,18 +13,18 @@ namespace ImageResizer
 
 		internal EncoderParameters CreateParameters()
 		{
-			var pams = new List<EncoderParameter>();
+			var paramList = new List<EncoderParameter>();
 
 			// Quality goes to the encoder as a long, for example 85 becomes 85L.
 			if (Quality.HasValue)
-				pams.Add(new EncoderParameter(Encoder.Quality, (long)Quality.Value));
+				paramList.Add(new EncoderParameter(Encoder.Quality, (long)Quality.Value));
 
 			// Stays null when no setting is given, so the encoder defaults apply.
 			EncoderParameters parms = null;
-			if (pams.Count > 0)
+			if (paramList.Count > 0)
 			{
 				parms = new EncoderParameters();
-				parms.Param = pams.ToArray();
+				parms.Param = paramList.ToArray();
 			}
 			return parms;
 		}
