@@ -169,15 +169,15 @@ public sealed partial class BatchProgressForm: Form {
                 // ProcessedCount is static, so it keeps counting across batches. Both calls run on
                 // the UI thread; closing aborts this worker.
                 if (!RetryPolicy.IsRegistered() && RetryPolicy.ProcessedCount >= 5) {
-                    this.Invoke(new UiCallback(() => MessageBox.Show(this, MainForm.LimitMessage, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)));
-                    this.Invoke(new UiCallback(Close));
+                    this.Invoke(new MethodInvoker(() => MessageBox.Show(this, MainForm.LimitMessage, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)));
+                    this.Invoke(new MethodInvoker(Close));
                 }
                 
                 RetryPolicy.ProcessedCount++;
             
                 // The position is stored plus one, so the first file shows as 1 of total.
                 SetResolution(filePosition++, path);
-                this.Invoke(new UiCallback(UpdateProgress));
+                this.Invoke(new MethodInvoker(UpdateProgress));
                 
                 // The stream is closed when the using block ends, right after decoding, so the
                 // decoded image is copied into one that no longer reads from it.
@@ -187,7 +187,7 @@ public sealed partial class BatchProgressForm: Form {
                             image = new Bitmap(decoded);
                         }
                     } catch (ArgumentException) {
-                        this.Invoke(new UiCallback(ShowInvalidImageTypeMessage));
+                        this.Invoke(new MethodInvoker(ShowInvalidImageTypeMessage));
                         continue;
                     }
                 }
@@ -206,7 +206,7 @@ public sealed partial class BatchProgressForm: Form {
                         case DialogResult.Cancel:
                             // Cancel closes through CloseForm, so finished is set and FormClosing
                             // does not abort this thread.
-                            this.Invoke(new UiCallback(CloseForm));
+                            this.Invoke(new MethodInvoker(CloseForm));
                             return;
                     }
                 }
@@ -219,15 +219,15 @@ public sealed partial class BatchProgressForm: Form {
                 image.Dispose();
             }
             
-            this.Invoke(new UiCallback(CloseForm));
+            this.Invoke(new MethodInvoker(CloseForm));
         } catch (ThreadAbortException) {
             throw;
         } catch (Exception exception) {
             // Any other error, such as a failed write, is shown and ends the batch by closing the
             // form. A failing Invoke, for example on an already closed form, is ignored.
             try {
-                this.Invoke(new UiCallback(() => MessageBox.Show(this, exception.Message, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Hand)));
-                this.Invoke(new UiCallback(CloseForm));
+                this.Invoke(new MethodInvoker(() => MessageBox.Show(this, exception.Message, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Hand)));
+                this.Invoke(new MethodInvoker(CloseForm));
             } catch (Exception) {
             }
         } finally {
