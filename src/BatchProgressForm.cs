@@ -30,14 +30,14 @@ public sealed partial class BatchProgressForm: Form {
     private int totalFileCount;
     private readonly string toPath;
     /// <summary>
-    /// Guards completedFileCount and resolution. They are written by the worker and read by
+    /// Guards completedFileCount and currentPath. They are written by the worker and read by
     /// UpdateProgress on the UI thread.
     /// </summary>
     private readonly object lockObject = new object();
     /// <summary>
-    /// Holds the path of the file currently being processed, despite its name.
+    /// Holds the path of the file currently being processed.
     /// </summary>
-    private string resolution = string.Empty;
+    private string currentPath = string.Empty;
     
     internal BatchProgressForm(List<string> filePathList, string toPath, BatchOptions jobState) {
         InitializeComponent();
@@ -51,7 +51,7 @@ public sealed partial class BatchProgressForm: Form {
         // With an empty list the label keeps an empty path. The progress bar stays at 0 because of
         // the zero check in UpdateProgress.
         if (filePathList.Count > 0) {
-            resolution = filePathList[0];
+            currentPath = filePathList[0];
         }
         
         UpdateProgress();
@@ -176,7 +176,7 @@ public sealed partial class BatchProgressForm: Form {
                 RetryPolicy.ProcessedCount++;
             
                 // The position is stored plus one, so the first file shows as 1 of total.
-                SetResolution(filePosition++, path);
+                SetCurrentFile(filePosition++, path);
                 this.Invoke(new MethodInvoker(UpdateProgress));
                 
                 // The stream is closed when the using block ends, right after decoding, so the
@@ -249,7 +249,7 @@ public sealed partial class BatchProgressForm: Form {
     /// </summary>
     private string GetShortenedPath() {
         IDeviceContext graphics = fileLabel.CreateGraphics();
-        string text = resolution;
+        string text = currentPath;
         // 10 pixels are left as a margin inside the form's width.
         int maxWidth = Size.Width - 10;
         while (TextRenderer.MeasureText(graphics, text, fileLabel.Font).Width > maxWidth
@@ -310,12 +310,12 @@ public sealed partial class BatchProgressForm: Form {
     }
         
     /// <summary>
-    /// The parameter name shadows the field. Only the stored value is incremented by one.
+    /// Only the stored value is incremented by one.
     /// </summary>
-    private void SetResolution(int completedFileCount, string resolution) {
+    private void SetCurrentFile(int filePosition, string path) {
         lock (lockObject) {
-            this.completedFileCount = completedFileCount + 1;
-            this.resolution = resolution;
+            completedFileCount = filePosition + 1;
+            currentPath = path;
         }
     }
 
