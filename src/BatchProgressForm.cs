@@ -141,8 +141,7 @@ public sealed partial class BatchProgressForm: Form {
     private string GetNewPathWithoutExtension(BatchOptions jobState, string originalPath, int fileIndex) {
         if (jobState.outputNamingType == 0) {
             string fileName = Path.GetFileNameWithoutExtension(originalPath);
-            string fileNamePrefix = jobState.fileNamePrefix;
-            return fileNamePrefix + fileName + StringDecoder.Decode(-282968789);
+            return jobState.fileNamePrefix + fileName + StringDecoder.Decode(-282968789);
         }
         
         // fileIndex only advances for images that were decoded, so skipped files do not leave gaps
