@@ -39,17 +39,17 @@ namespace ImageResizer
 
         private void txtIgnoreImageSize_TextChanged(object sender, EventArgs e)
         {
-            System.Text.RegularExpressions.Regex objRgxtPattern = new System.Text.RegularExpressions.Regex(@"[^\d]");
+            System.Text.RegularExpressions.Regex objRgxPattern = new System.Text.RegularExpressions.Regex(@"[^\d]");
 
             // Taken before any rewrite, minus one, to stand on the character just typed. Stripping
             // it moves the caret back to where it stood; Math.Max keeps a caret at the very start
             // from going to -1.
             int intPosCaret = txtIgnoreImageSize.SelectionStart - 1;
-            if (objRgxtPattern.IsMatch(txtIgnoreImageSize.Text))
+            if (objRgxPattern.IsMatch(txtIgnoreImageSize.Text))
             {
                 // Setting Text raises TextChanged again, but the stripped text no longer matches,
                 // so the handler stops after one pass.
-                txtIgnoreImageSize.Text = objRgxtPattern.Replace(txtIgnoreImageSize.Text, "");
+                txtIgnoreImageSize.Text = objRgxPattern.Replace(txtIgnoreImageSize.Text, "");
                 txtIgnoreImageSize.Select(Math.Max(intPosCaret, 0), 0);
                 MessageBox.Show("You may only use positive numbers.", "Incorrect Format", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
