@@ -30,14 +30,14 @@ public sealed partial class BatchProgressForm: Form {
     private int totalFileCount;
     private readonly string toPath;
     /// <summary>
-    /// Guards completedFileCount and resolution. They are written by the worker and read by
+    /// Guards completedFileCount and currentPath. They are written by the worker and read by
     /// UpdateProgress on the UI thread.
     /// </summary>
     private readonly object lockObject = new object();
     /// <summary>
-    /// Holds the path of the file currently being processed, despite its name.
+    /// Holds the path of the file currently being processed.
     /// </summary>
-    private string resolution = string.Empty;
+    private string currentPath = string.Empty;
     
     internal BatchProgressForm(List<string> filePathList, string toPath, BatchOptions jobState) {
         InitializeComponent();
@@ -51,7 +51,7 @@ public sealed partial class BatchProgressForm: Form {
         // With an empty list the label keeps an empty path. The progress bar stays at 0 because of
         // the zero check in UpdateProgress.
         if (filePathList.Count > 0) {
-            resolution = filePathList[0];
+            currentPath = filePathList[0];
         }
         
         UpdateProgress();
@@ -141,8 +141,7 @@ public sealed partial class BatchProgressForm: Form {
     private string GetNewPathWithoutExtension(BatchOptions jobState, string originalPath, int fileIndex) {
         if (jobState.outputNamingType == 0) {
             string fileName = Path.GetFileNameWithoutExtension(originalPath);
-            string fileNamePrefix = jobState.fileNamePrefix;
-            return fileNamePrefix + fileName + StringDecoder.Decode(-282968789);
+            return jobState.fileNamePrefix + fileName + StringDecoder.Decode(-282968789);
         }
         
         // fileIndex only advances for images that were decoded, so skipped files do not leave gaps
@@ -169,15 +168,15 @@ public sealed partial class BatchProgressForm: Form {
                 // ProcessedCount is static, so it keeps counting across batches. Both calls run on
                 // the UI thread; closing aborts this worker.
                 if (!RetryPolicy.IsRegistered() && RetryPolicy.ProcessedCount >= 5) {
-                    this.Invoke(new UiCallback(() => MessageBox.Show(this, MainForm.LimitMessage, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)));
-                    this.Invoke(new UiCallback(Close));
+                    this.Invoke(new MethodInvoker(() => MessageBox.Show(this, MainForm.LimitMessage, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)));
+                    this.Invoke(new MethodInvoker(Close));
                 }
                 
                 RetryPolicy.ProcessedCount++;
             
                 // The position is stored plus one, so the first file shows as 1 of total.
-                SetResolution(filePosition++, path);
-                this.Invoke(new UiCallback(UpdateProgress));
+                SetCurrentFile(filePosition++, path);
+                this.Invoke(new MethodInvoker(UpdateProgress));
                 
                 // The stream is closed when the using block ends, right after decoding, so the
                 // decoded image is copied into one that no longer reads from it.
@@ -187,7 +186,7 @@ public sealed partial class BatchProgressForm: Form {
                             image = new Bitmap(decoded);
                         }
                     } catch (ArgumentException) {
-                        this.Invoke(new UiCallback(ShowInvalidImageTypeMessage));
+                        this.Invoke(new MethodInvoker(ShowInvalidImageTypeMessage));
                         continue;
                     }
                 }
@@ -206,7 +205,7 @@ public sealed partial class BatchProgressForm: Form {
                         case DialogResult.Cancel:
                             // Cancel closes through CloseForm, so finished is set and FormClosing
                             // does not abort this thread.
-                            this.Invoke(new UiCallback(CloseForm));
+                            this.Invoke(new MethodInvoker(CloseForm));
                             return;
                     }
                 }
@@ -219,15 +218,15 @@ public sealed partial class BatchProgressForm: Form {
                 image.Dispose();
             }
             
-            this.Invoke(new UiCallback(CloseForm));
+            this.Invoke(new MethodInvoker(CloseForm));
         } catch (ThreadAbortException) {
             throw;
         } catch (Exception exception) {
             // Any other error, such as a failed write, is shown and ends the batch by closing the
             // form. A failing Invoke, for example on an already closed form, is ignored.
             try {
-                this.Invoke(new UiCallback(() => MessageBox.Show(this, exception.Message, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Hand)));
-                this.Invoke(new UiCallback(CloseForm));
+                this.Invoke(new MethodInvoker(() => MessageBox.Show(this, exception.Message, StringDecoder.Decode(-282971391), MessageBoxButtons.OK, MessageBoxIcon.Hand)));
+                this.Invoke(new MethodInvoker(CloseForm));
             } catch (Exception) {
             }
         } finally {
@@ -249,7 +248,7 @@ public sealed partial class BatchProgressForm: Form {
     /// </summary>
     private string GetShortenedPath() {
         IDeviceContext graphics = fileLabel.CreateGraphics();
-        string text = resolution;
+        string text = currentPath;
         // 10 pixels are left as a margin inside the form's width.
         int maxWidth = Size.Width - 10;
         while (TextRenderer.MeasureText(graphics, text, fileLabel.Font).Width > maxWidth
@@ -310,12 +309,12 @@ public sealed partial class BatchProgressForm: Form {
     }
         
     /// <summary>
-    /// The parameter name shadows the field. Only the stored value is incremented by one.
+    /// Only the stored value is incremented by one.
     /// </summary>
-    private void SetResolution(int completedFileCount, string resolution) {
+    private void SetCurrentFile(int filePosition, string path) {
         lock (lockObject) {
-            this.completedFileCount = completedFileCount + 1;
-            this.resolution = resolution;
+            completedFileCount = filePosition + 1;
+            currentPath = path;
         }
     }
 
