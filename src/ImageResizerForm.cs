@@ -959,7 +959,6 @@ namespace ImageResizer
 			try
 			{
 				Bitmap InputBitmap = new Bitmap(InputPath);
-				double RatioY;
 				int NewX, NewY;
 				switch (ResizeMode)
 				{
