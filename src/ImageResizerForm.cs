@@ -608,16 +608,16 @@ namespace ImageResizer
 				{
 					OutputDir = Path.Combine(InputDir, "Resized");
 				}
-				String odLabel = "Input Directory: " + InputDir, idLabel = "Output Directory: " + OutputDir;
+				String idLabel = "Input Directory: " + InputDir, odLabel = "Output Directory: " + OutputDir;
 				
 				Graphics G = InputDirectoryLabel.CreateGraphics();
 				Font F = InputFilesListBox.Font;
 				
-				odLabel = CleanupDirName(odLabel, G, F, InputDirectoryLabel.Size);
-				idLabel = CleanupDirName(idLabel, G, F, OutputDirectoryLabel.Size);
+				idLabel = CleanupDirName(idLabel, G, F, InputDirectoryLabel.Size);
+				odLabel = CleanupDirName(odLabel, G, F, OutputDirectoryLabel.Size);
 				G.Dispose();
-				InputDirectoryLabel.Text = odLabel;
-				OutputDirectoryLabel.Text = idLabel;
+				InputDirectoryLabel.Text = idLabel;
+				OutputDirectoryLabel.Text = odLabel;
 				LoadFiles(false);
 				if (InputFilesListBox.Items.Count > 0)
 					ResizeButton.Enabled = true;
