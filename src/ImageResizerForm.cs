@@ -823,7 +823,7 @@ namespace ImageResizer
 		{
 			// the main resizing loop.  We traverse the list of indices of the selected files in inputFileList and then
 			// process it for resize
-			bool anyErrors = true;
+			bool allSucceeded = true;
 			// The list box is disabled for the whole run, so CheckedIndices stays fixed while this
 			// loop reads it.
 			for (int i = 0; i < InputFilesListBox.CheckedIndices.Count; i++)
@@ -837,13 +837,13 @@ namespace ImageResizer
 
 				// Stays true only while every ResizeFile call returns true. Files skipped because
 				// they already exist count as success.
-				anyErrors &= ResizeFile(inputFilename, outputFilename);
+				allSucceeded &= ResizeFile(inputFilename, outputFilename);
 				
 				if (OnProgressEvent != null)
 					OnProgressEvent (this, new EventArgs());
 			}
 
-			if (!anyErrors)
+			if (!allSucceeded)
 				MessageBox.Show (
 					"There were some errors during processing.  Some files may not have been created properly",
 					"Warning: Resize Errors");
