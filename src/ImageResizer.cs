@@ -51,7 +51,7 @@ class ImageResizer
         Bitmap img;
         Bitmap newBitmap = null;
 
-        string DimensionName = "";
+        string ImageResolution = "";
         string ImageHeight = "";
         string ImageWidth = "";
         String[] my_array = new String[8];
@@ -101,14 +101,14 @@ class ImageResizer
                 {
                     _filePath = _InputPath;
                     _image = Image.FromFile(_InputPath);
-                    DimensionName = _image.HorizontalResolution.ToString();
+                    ImageResolution = _image.HorizontalResolution.ToString();
                     ImageHeight = _image.Height.ToString();
                     ImageWidth = _image.Width.ToString();
                     // Appends one line per run, for example "800,600,96" for width, height and
                     // horizontal DPI.
                     System.IO.FileStream outStream = new System.IO.FileStream(strOutputPath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
                     System.IO.StreamWriter writerObj = new System.IO.StreamWriter(outStream);
-                    writerObj.WriteLine(ImageWidth + "," + ImageHeight + "," + DimensionName);
+                    writerObj.WriteLine(ImageWidth + "," + ImageHeight + "," + ImageResolution);
                     writerObj.Flush();
                     writerObj.Close();
                     _image.Dispose();
