@@ -47,7 +47,6 @@ class ImageResizer
         String strOutputPath = Reader.GetValue("pathParameters", typeof(System.String)).ToString();
 
 
-        Bitmap img2;
         Bitmap img;
         Bitmap newBitmap = null;
 
@@ -145,7 +144,6 @@ class ImageResizer
 
                 img = new Bitmap(_image, targetWidth, targetHeight);
                 _image.Dispose();
-                img2 = img;
                 newBitmap = null;
                 System.IO.Stream imageStreamSource = new System.IO.MemoryStream();
                 string mime = DeriveFileType(_InputPath);
@@ -170,11 +168,11 @@ class ImageResizer
                 // Encodes into memory with the chosen codec and quality, then reloads it, which
                 // throws if the encoding does not read back. Those bytes are written to _OutputPath
                 // as they are, so the file keeps the chosen quality and is compressed once.
-                img2.Save(imageStreamSource, codec, p);
+                img.Save(imageStreamSource, codec, p);
                 newBitmap = new Bitmap(imageStreamSource);
                 File.WriteAllBytes(_OutputPath, ((MemoryStream)imageStreamSource).ToArray());
                 newBitmap.Dispose();
-                img2.Dispose();
+                img.Dispose();
                 imageStreamSource.Dispose();
 
             }
@@ -203,7 +201,6 @@ class ImageResizer
 
                 img = new Bitmap(_image, targetWidth, targetHeight);
                 _image.Dispose();
-                img2 = img;
                 newBitmap = null;
                 System.IO.Stream imageStreamSource = new System.IO.MemoryStream();
                 string mime = DeriveFileType(_InputPath);
@@ -220,11 +217,11 @@ class ImageResizer
                 EncoderParameters p = new EncoderParameters(1);
                 p.Param[0] = myEncParam;
 
-                img2.Save(imageStreamSource, codec, p);
+                img.Save(imageStreamSource, codec, p);
                 newBitmap = new Bitmap(imageStreamSource);
                 File.WriteAllBytes(_OutputPath, ((MemoryStream)imageStreamSource).ToArray());
                 newBitmap.Dispose();
-                img2.Dispose();
+                img.Dispose();
                 imageStreamSource.Dispose();
 
             }
