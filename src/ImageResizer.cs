@@ -323,8 +323,7 @@ class ImageResizer
     /// </summary>
     public static ImageFormat ImageFormatFromMimeType(string mimeType)
     {
-        string mt = mimeType;
-        switch (mt)
+        switch (mimeType)
         {
 
             case "MIME_JPG": return ImageFormat.Jpeg;
