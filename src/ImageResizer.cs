@@ -44,7 +44,7 @@ class ImageResizer
         String PrintWidth = Reader.GetValue("PrintWidth", typeof(System.String)).ToString();
         String PrintHeight = Reader.GetValue("PrintHeight", typeof(System.String)).ToString();
         String strOutputParameters = Reader.GetValue("OutputParameters", typeof(System.String)).ToString();
-        String strOutputPath = Reader.GetValue("pathParameters", typeof(System.String)).ToString();
+        String strParametersPath = Reader.GetValue("pathParameters", typeof(System.String)).ToString();
 
 
         Bitmap img;
@@ -56,7 +56,7 @@ class ImageResizer
         String[] my_array = new String[8];
         my_array[0] = _InputPath;
         my_array[1] = _OutputPath;
-        my_array[2] = strOutputPath;
+        my_array[2] = strParametersPath;
         my_array[3] = thWidth;
         my_array[4] = thQuality;
         my_array[5] = strAction;
@@ -76,7 +76,7 @@ class ImageResizer
             // and the rest keep their config values.
             try
             {
-                strOutputPath = args[2].ToString();
+                strParametersPath = args[2].ToString();
                 thWidth = args[3].ToString(); ;
                 thQuality = args[4].ToString();
                 strAction = args[5].ToString();
@@ -105,7 +105,7 @@ class ImageResizer
                     ImageWidth = _image.Width.ToString();
                     // Appends one line per run, for example "800,600,96" for width, height and
                     // horizontal DPI.
-                    System.IO.FileStream outStream = new System.IO.FileStream(strOutputPath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
+                    System.IO.FileStream outStream = new System.IO.FileStream(strParametersPath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
                     System.IO.StreamWriter writerObj = new System.IO.StreamWriter(outStream);
                     writerObj.WriteLine(ImageWidth + "," + ImageHeight + "," + ImageResolution);
                     writerObj.Flush();
