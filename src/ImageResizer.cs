@@ -31,7 +31,6 @@ class ImageResizer
     [STAThread]
     public static void Main(string[] args)
     {
-        args.ToString();
         
 
 
