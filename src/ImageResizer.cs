@@ -31,7 +31,6 @@ class ImageResizer
     [STAThread]
     public static void Main(string[] args)
     {
-        args.ToString();
         
 
 
@@ -44,20 +43,19 @@ class ImageResizer
         String PrintWidth = Reader.GetValue("PrintWidth", typeof(System.String)).ToString();
         String PrintHeight = Reader.GetValue("PrintHeight", typeof(System.String)).ToString();
         String strOutputParameters = Reader.GetValue("OutputParameters", typeof(System.String)).ToString();
-        String strOutputPath = Reader.GetValue("pathParameters", typeof(System.String)).ToString();
+        String strParametersPath = Reader.GetValue("pathParameters", typeof(System.String)).ToString();
 
 
-        Bitmap img2;
         Bitmap img;
         Bitmap newBitmap = null;
 
-        string DimensionName = "";
+        string ImageResolution = "";
         string ImageHeight = "";
         string ImageWidth = "";
         String[] my_array = new String[8];
         my_array[0] = _InputPath;
         my_array[1] = _OutputPath;
-        my_array[2] = strOutputPath;
+        my_array[2] = strParametersPath;
         my_array[3] = thWidth;
         my_array[4] = thQuality;
         my_array[5] = strAction;
@@ -77,7 +75,7 @@ class ImageResizer
             // and the rest keep their config values.
             try
             {
-                strOutputPath = args[2].ToString();
+                strParametersPath = args[2].ToString();
                 thWidth = args[3].ToString(); ;
                 thQuality = args[4].ToString();
                 strAction = args[5].ToString();
@@ -101,14 +99,14 @@ class ImageResizer
                 {
                     _filePath = _InputPath;
                     _image = Image.FromFile(_InputPath);
-                    DimensionName = _image.HorizontalResolution.ToString();
+                    ImageResolution = _image.HorizontalResolution.ToString();
                     ImageHeight = _image.Height.ToString();
                     ImageWidth = _image.Width.ToString();
                     // Appends one line per run, for example "800,600,96" for width, height and
                     // horizontal DPI.
-                    System.IO.FileStream outStream = new System.IO.FileStream(strOutputPath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
+                    System.IO.FileStream outStream = new System.IO.FileStream(strParametersPath, FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
                     System.IO.StreamWriter writerObj = new System.IO.StreamWriter(outStream);
-                    writerObj.WriteLine(ImageWidth + "," + ImageHeight + "," + DimensionName);
+                    writerObj.WriteLine(ImageWidth + "," + ImageHeight + "," + ImageResolution);
                     writerObj.Flush();
                     writerObj.Close();
                     _image.Dispose();
@@ -145,7 +143,6 @@ class ImageResizer
 
                 img = new Bitmap(_image, targetWidth, targetHeight);
                 _image.Dispose();
-                img2 = img;
                 newBitmap = null;
                 System.IO.Stream imageStreamSource = new System.IO.MemoryStream();
                 string mime = DeriveFileType(_InputPath);
@@ -170,11 +167,11 @@ class ImageResizer
                 // Encodes into memory with the chosen codec and quality, then reloads it, which
                 // throws if the encoding does not read back. Those bytes are written to _OutputPath
                 // as they are, so the file keeps the chosen quality and is compressed once.
-                img2.Save(imageStreamSource, codec, p);
+                img.Save(imageStreamSource, codec, p);
                 newBitmap = new Bitmap(imageStreamSource);
                 File.WriteAllBytes(_OutputPath, ((MemoryStream)imageStreamSource).ToArray());
                 newBitmap.Dispose();
-                img2.Dispose();
+                img.Dispose();
                 imageStreamSource.Dispose();
 
             }
@@ -203,7 +200,6 @@ class ImageResizer
 
                 img = new Bitmap(_image, targetWidth, targetHeight);
                 _image.Dispose();
-                img2 = img;
                 newBitmap = null;
                 System.IO.Stream imageStreamSource = new System.IO.MemoryStream();
                 string mime = DeriveFileType(_InputPath);
@@ -220,11 +216,11 @@ class ImageResizer
                 EncoderParameters p = new EncoderParameters(1);
                 p.Param[0] = myEncParam;
 
-                img2.Save(imageStreamSource, codec, p);
+                img.Save(imageStreamSource, codec, p);
                 newBitmap = new Bitmap(imageStreamSource);
                 File.WriteAllBytes(_OutputPath, ((MemoryStream)imageStreamSource).ToArray());
                 newBitmap.Dispose();
-                img2.Dispose();
+                img.Dispose();
                 imageStreamSource.Dispose();
 
             }
@@ -326,8 +322,7 @@ class ImageResizer
     /// </summary>
     public static ImageFormat ImageFormatFromMimeType(string mimeType)
     {
-        string mt = mimeType;
-        switch (mt)
+        switch (mimeType)
         {
 
             case "MIME_JPG": return ImageFormat.Jpeg;

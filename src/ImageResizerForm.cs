@@ -608,16 +608,16 @@ namespace ImageResizer
 				{
 					OutputDir = Path.Combine(InputDir, "Resized");
 				}
-				String odLabel = "Input Directory: " + InputDir, idLabel = "Output Directory: " + OutputDir;
+				String idLabel = "Input Directory: " + InputDir, odLabel = "Output Directory: " + OutputDir;
 				
 				Graphics G = InputDirectoryLabel.CreateGraphics();
 				Font F = InputFilesListBox.Font;
 				
-				odLabel = CleanupDirName(odLabel, G, F, InputDirectoryLabel.Size);
-				idLabel = CleanupDirName(idLabel, G, F, OutputDirectoryLabel.Size);
+				idLabel = CleanupDirName(idLabel, G, F, InputDirectoryLabel.Size);
+				odLabel = CleanupDirName(odLabel, G, F, OutputDirectoryLabel.Size);
 				G.Dispose();
-				InputDirectoryLabel.Text = odLabel;
-				OutputDirectoryLabel.Text = idLabel;
+				InputDirectoryLabel.Text = idLabel;
+				OutputDirectoryLabel.Text = odLabel;
 				LoadFiles(false);
 				if (InputFilesListBox.Items.Count > 0)
 					ResizeButton.Enabled = true;
@@ -823,7 +823,7 @@ namespace ImageResizer
 		{
 			// the main resizing loop.  We traverse the list of indices of the selected files in inputFileList and then
 			// process it for resize
-			bool anyErrors = true;
+			bool allSucceeded = true;
 			// The list box is disabled for the whole run, so CheckedIndices stays fixed while this
 			// loop reads it.
 			for (int i = 0; i < InputFilesListBox.CheckedIndices.Count; i++)
@@ -837,13 +837,13 @@ namespace ImageResizer
 
 				// Stays true only while every ResizeFile call returns true. Files skipped because
 				// they already exist count as success.
-				anyErrors &= ResizeFile(inputFilename, outputFilename);
+				allSucceeded &= ResizeFile(inputFilename, outputFilename);
 				
 				if (OnProgressEvent != null)
 					OnProgressEvent (this, new EventArgs());
 			}
 
-			if (!anyErrors)
+			if (!allSucceeded)
 				MessageBox.Show (
 					"There were some errors during processing.  Some files may not have been created properly",
 					"Warning: Resize Errors");
@@ -959,7 +959,6 @@ namespace ImageResizer
 			try
 			{
 				Bitmap InputBitmap = new Bitmap(InputPath);
-				double RatioY;
 				int NewX, NewY;
 				switch (ResizeMode)
 				{
