@@ -39,11 +39,11 @@ namespace ImageResizer
             STK.Source = images[Zähler];
 
 
-            btn_Left.MouseMove += (param0, param1) => { btn_Left.Opacity = 0.5; };
-            btn_Left.MouseLeave += (param0, param1) => { btn_Left.Opacity = 1; };
+            btn_Left.MouseMove += (o, a) => { btn_Left.Opacity = 0.5; };
+            btn_Left.MouseLeave += (o, a) => { btn_Left.Opacity = 1; };
 
-            btn_Right.MouseMove += (param0, param1) => { btn_Right.Opacity = 0.5; };
-            btn_Right.MouseLeave += (param0, param1) => { btn_Right.Opacity = 1; };
+            btn_Right.MouseMove += (o, a) => { btn_Right.Opacity = 0.5; };
+            btn_Right.MouseLeave += (o, a) => { btn_Right.Opacity = 1; };
 
             Counter(Zähler);
 
