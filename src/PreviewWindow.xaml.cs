@@ -17,14 +17,12 @@ namespace ImageResizer
         int Zähler;
 
         /// <summary>
-        /// Keeps the caller's list itself rather than the empty one created just before, and shows
-        /// the first picture, since Zähler starts at 0.
+        /// Keeps the caller's list itself and shows the first picture, since Zähler starts at 0.
         /// </summary>
         public PreviewWindow(List <BitmapImage> bilder)
         {
             InitializeComponent();
 
-            images = new List<BitmapImage>();
             images = bilder;
 
             // With no pictures the window stays blank: no counter, no hover or key handlers, and
