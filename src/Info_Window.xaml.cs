@@ -1,14 +1,13 @@
 using System;
 using System.Diagnostics;
 using System.Windows;
-using System.Windows.Markup;
 
 namespace ImageResizer
 {
     /// <summary>
     /// Interaktionslogik für Info_Window.xaml
     /// </summary>
-    public partial class INFO_Window : Window, IComponentConnector
+    public partial class INFO_Window : Window
     {
         #region [ Constructor ]
 
