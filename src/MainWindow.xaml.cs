@@ -245,7 +245,7 @@ namespace ImageResizer
                 Bericht.Original_FileName = System.IO.Path.GetFileName(path);
                 Bericht.Original_Width = Original_Größe.Width.ToString();
                 Bericht.Original_Height = Original_Größe.Height.ToString();
-                Bericht.Original_SizeMB = (new FileInfo(path).Length / 1024).ToString();
+                Bericht.Original_SizeKB = (new FileInfo(path).Length / 1024).ToString();
 
                 string ziel = System.IO.Path.Combine(ordner.SelectedPath, Neuer_Name(path));
                 // Same format as the source file.
@@ -259,7 +259,7 @@ namespace ImageResizer
                 Bericht.New_FileName = System.IO.Path.GetFileName(ziel);
                 Bericht.New_Width = AktivePreviewImage.PixelWidth.ToString();
                 Bericht.New_Height = AktivePreviewImage.PixelHeight.ToString();
-                Bericht.New_SizeMB = (new FileInfo(ziel).Length / 1024).ToString();
+                Bericht.New_SizeKB = (new FileInfo(ziel).Length / 1024).ToString();
                 Bericht.Write_Bericht();
             }
             Bericht.Close_Bericht();
@@ -382,12 +382,12 @@ namespace ImageResizer
         public static string Original_FileName { get; set; }
         public static string Original_Width { get; set; }
         public static string Original_Height { get; set; }
-        public static string Original_SizeMB { get; set; }
+        public static string Original_SizeKB { get; set; }
 
         public static string New_FileName { get; set; }
         public static string New_Width { get; set; }
         public static string New_Height { get; set; }
-        public static string New_SizeMB { get; set; }
+        public static string New_SizeKB { get; set; }
 
         public static void Start_Bericht(string path)
         {
@@ -409,11 +409,11 @@ namespace ImageResizer
             // properties just print as empty.
             var Bericht_Title_File_O = Original_FileName.ToString();
             var Bericht_Title_Dimensions_O = Original_Width + " x " + Original_Height + " px";
-            var Bericht_Title_SizeMB_O = Original_SizeMB + " KB";
+            var Bericht_Title_SizeKB_O = Original_SizeKB + " KB";
 
             var Bericht_Title_File_N = New_FileName.ToString();
             var Bericht_Title_Dimensions_N = New_Width + " x " + New_Height + " px";
-            var Bericht_Title_SizeMB_N = New_SizeMB + " KB";
+            var Bericht_Title_SizeKB_N = New_SizeKB + " KB";
 
             var Bericht_New = new System.Text.StringBuilder[3];
             Bericht_New[0] = new System.Text.StringBuilder();
@@ -429,7 +429,7 @@ namespace ImageResizer
              Bericht_Title_Dimensions_O, "- - ->", Bericht_Title_Dimensions_N);
 
             Bericht_New[2].AppendFormat("{0,-20}       {1,5:N1}       {2,-20}  ",
-             Bericht_Title_SizeMB_O, "- - ->", Bericht_Title_SizeMB_N);
+             Bericht_Title_SizeKB_O, "- - ->", Bericht_Title_SizeKB_N);
 
 
             wr.WriteLine();
