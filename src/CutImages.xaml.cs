@@ -64,7 +64,7 @@ namespace ImageResizer
 
         public bool Cutt { get; private set; }
 
-        public bool CLipBoard { get; set; }
+        public bool ClipBoard { get; set; }
 
         public string AktivePreviewImage { get; private set; }
 
@@ -848,7 +848,7 @@ namespace ImageResizer
         {
             if (AktivePreviewImage == string.Empty || AktivePreviewImage == null) return;
             // The flag is set before the conversion and is not cleared here.
-            CLipBoard = true;
+            ClipBoard = true;
 
             MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
 

@@ -219,19 +219,19 @@ namespace ImageResizer
         }
 
         /// <summary>
-        /// Converts each path as SinglePreview does. With CutImages.CLipBoard the image goes to the
+        /// Converts each path as SinglePreview does. With CutImages.ClipBoard the image goes to the
         /// clipboard, otherwise into the chosen folder, with a log of old and new sizes.
         /// </summary>
         public void ConvertToImage(List<string> paths)
         {
-            if (Cut.CLipBoard)
+            if (Cut.ClipBoard)
             {
                 foreach (string path in paths)
                 {
                     SinglePreview(path, false);
                     Clipboard.SetImage(AktivePreviewImage);
                 }
-                Cut.CLipBoard = false;
+                Cut.ClipBoard = false;
                 return;
             }
 
