@@ -97,7 +97,7 @@ namespace ImageResizer
         public Size OriginalImageSize {get; private set; }
         private System.Windows.Size NewImageSize { get; set; }
 
-        public Size Textlenght = new Size(0, 0);
+        public Size Textlength = new Size(0, 0);
 
         public Beschriften_Grid BeschrWindow = new Beschriften_Grid();
 
