@@ -652,14 +652,14 @@ namespace ImageResizer
         {
             AktiveImage_Url = source;
 
-            MainWindow THIS = Application.Current.MainWindow as MainWindow;
-            THIS.Show_Beschriftung = false;
-            THIS.SinglePreview(AktiveImage_Url, false);
-            THIS.Show_Beschriftung = true;
+            MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
+            mainWindow.Show_Beschriftung = false;
+            mainWindow.SinglePreview(AktiveImage_Url, false);
+            mainWindow.Show_Beschriftung = true;
 
             // Read after SinglePreview; this size sets the render target in Set_Beschr_Image.
-            Image_Size = new System.Windows.Size(THIS.AktivePreviewImage.PixelWidth, THIS.AktivePreviewImage.PixelHeight);
-            ImageBrush Aktive_Preview = new ImageBrush(THIS.AktivePreviewImage);
+            Image_Size = new System.Windows.Size(mainWindow.AktivePreviewImage.PixelWidth, mainWindow.AktivePreviewImage.PixelHeight);
+            ImageBrush Aktive_Preview = new ImageBrush(mainWindow.AktivePreviewImage);
             Aktive_Preview.Stretch = Stretch.Uniform;
             Aktive_Image.Background = Aktive_Preview;
 
@@ -1003,11 +1003,11 @@ namespace ImageResizer
         /// </summary>
         private void Aktive_Beschriftung_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            MainWindow THIS = Application.Current.MainWindow as MainWindow;
+            MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
             Cut_Image.Bild_Beschriften_Setzen(false);
 
-            THIS.Show_Beschriftung = true;
-            THIS.SinglePreview(AktiveImage_Url, true);
+            mainWindow.Show_Beschriftung = true;
+            mainWindow.SinglePreview(AktiveImage_Url, true);
         }
 
         /// <summary>

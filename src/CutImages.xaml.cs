@@ -514,17 +514,17 @@ namespace ImageResizer
             if (aktiveImage == string.Empty || aktiveImage == null) return;
             AktivePreviewImage = aktiveImage;
 
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
-            App.SinglePreview(aktiveImage, window);
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
+            mainWindow.SinglePreview(aktiveImage, window);
 
             // With window false, the panel itself is refreshed, and only if it is showing.
             if (!window)
             {
                 if (this.Visibility == Visibility.Visible)
                 {
-                    // Called after SinglePreview, whose App.AktivePreviewImage it reads.
-                    SetPreviewImage(App.AktivePreviewImage, AktivePreviewImage);
-                    AktiveImage = App.AktivePreviewImage;
+                    // Called after SinglePreview, whose mainWindow.AktivePreviewImage it reads.
+                    SetPreviewImage(mainWindow.AktivePreviewImage, AktivePreviewImage);
+                    AktiveImage = mainWindow.AktivePreviewImage;
                 }
 
                 // Keeps the watermark editor on the same image when it is open.
@@ -836,8 +836,8 @@ namespace ImageResizer
                 BG_CutImage.Visibility = Visibility.Visible;
             }
 
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
-            App.Check_EASYWatermark();
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
+            mainWindow.Check_EASYWatermark();
 
             this.UpdateLayout();            
         }
@@ -850,12 +850,12 @@ namespace ImageResizer
             // The flag is set before the conversion and is not cleared here.
             ClipBoard = true;
 
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
 
             List<string> imagePath = new List<string>();
             imagePath.Add(AktivePreviewImage);
             // ConvertToImage takes a list, so the single image is wrapped in one.
-            App.ConvertToImage(imagePath);
+            mainWindow.ConvertToImage(imagePath);
         }
 
         private void BTN_SINGLE_SAVE_MouseDown(object sender, MouseButtonEventArgs e)
@@ -863,8 +863,8 @@ namespace ImageResizer
             if (AktivePreviewImage == string.Empty || AktivePreviewImage == null) return;
 
             // Without the clipboard flag, ConvertToImage saves the image into a chosen folder.
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
-            App.ConvertToImage(new List<string>() { AktivePreviewImage });
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
+            mainWindow.ConvertToImage(new List<string>() { AktivePreviewImage });
         }
 
         #region Rezise_Move Methoden
