@@ -144,7 +144,7 @@ namespace ImageResizer
         /// call UpdateImage. Callers that want one render clear change_text first, as Uebernehmen
         /// does.
         /// </summary>
-        public void SetText(string text, Typeface schrifArt, Brush Farbe, int textscale)
+        public void SetText(string text, Typeface schriftArt, Brush Farbe, int textscale)
         {
             txt_Beschriften.Text = text;
             Text = text;
@@ -162,12 +162,12 @@ namespace ImageResizer
                 }
             }
 
-            SchriftArt = schrifArt;
+            SchriftArt = schriftArt;
             txt_Beschriften.FontFamily = SchriftArt.FontFamily;
 
             foreach (ListBoxItem item in box_Schriften.Items)
             {
-                if (item.FontFamily.ToString() == schrifArt.FontFamily.ToString())
+                if (item.FontFamily.ToString() == schriftArt.FontFamily.ToString())
                 {
                     box_Schriften.SelectedItem = item;
                 }
