@@ -1080,7 +1080,7 @@ namespace ImageResizer
         /// </summary>
         private void btn_SAVE_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            string url_for_deserialize = String.Empty;
+            string url_for_serialize = String.Empty;
             SaveFileDialog save = new SaveFileDialog();
             save.Filter = "rEASYze files (*.rsz)|*.rsz";
             // lbl_Profil shows "---" until a profile is saved or loaded; that is not an existing
@@ -1105,11 +1105,11 @@ namespace ImageResizer
             // typed.
             if (System.IO.Path.HasExtension(save.FileName) == false)
             {
-                url_for_deserialize = save.FileName + ".rsz";
+                url_for_serialize = save.FileName + ".rsz";
             }
             else
             {
-                url_for_deserialize = save.FileName;
+                url_for_serialize = save.FileName;
             }
 
             Beschriftung_Save beschriftung_Save = new Beschriftung_Save();
@@ -1119,11 +1119,11 @@ namespace ImageResizer
             beschriftung_Save.Rechts_Unten = new BeschriftungsBild_Save(this.Rechts_Unten);
             beschriftung_Save.Mitte = new BeschriftungsBild_Save(this.Mitte);
 
-            beschriftung_Save.Serialize(url_for_deserialize);
+            beschriftung_Save.Serialize(url_for_serialize);
 
-            lbl_Profil.Content = url_for_deserialize.ToString();
+            lbl_Profil.Content = url_for_serialize.ToString();
 
-            Einstellungen.AktiveProfilePath = url_for_deserialize.ToString();
+            Einstellungen.AktiveProfilePath = url_for_serialize.ToString();
         }
         private void btn_LOAD_MouseDown(object sender, MouseButtonEventArgs e)
         {
