@@ -476,9 +476,7 @@ namespace ImageResizer
                 bitmap.Dispose();
                 bitmap = null;
 
-                BitmapImage image = previewImage;
-
-                var brush = new ImageBrush(image);
+                var brush = new ImageBrush(previewImage);
                 brush.Stretch = Stretch.Uniform;
                 Grid_BG.Width = widthSize;
                 Grid_BG.Height = heightSize;
@@ -487,7 +485,6 @@ namespace ImageResizer
                 Grid_BG.UpdateLayout();
                 Grid_BG.Background = brush;
 
-                image = null;
                 previewImage = null;                
             }
             catch (Exception)
