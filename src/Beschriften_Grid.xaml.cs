@@ -144,7 +144,7 @@ namespace ImageResizer
         /// call UpdateImage. Callers that want one render clear change_text first, as Uebernehmen
         /// does.
         /// </summary>
-        public void SetText(string text, Typeface schrifArt, Brush Farbe, int textscale)
+        public void SetText(string text, Typeface schriftArt, Brush Farbe, int textscale)
         {
             txt_Beschriften.Text = text;
             Text = text;
@@ -162,12 +162,12 @@ namespace ImageResizer
                 }
             }
 
-            SchriftArt = schrifArt;
+            SchriftArt = schriftArt;
             txt_Beschriften.FontFamily = SchriftArt.FontFamily;
 
             foreach (ListBoxItem item in box_Schriften.Items)
             {
-                if (item.FontFamily.ToString() == schrifArt.FontFamily.ToString())
+                if (item.FontFamily.ToString() == schriftArt.FontFamily.ToString())
                 {
                     box_Schriften.SelectedItem = item;
                 }
@@ -652,14 +652,14 @@ namespace ImageResizer
         {
             AktiveImage_Url = source;
 
-            MainWindow THIS = Application.Current.MainWindow as MainWindow;
-            THIS.Show_Beschriftung = false;
-            THIS.SinglePreview(AktiveImage_Url, false);
-            THIS.Show_Beschriftung = true;
+            MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
+            mainWindow.Show_Beschriftung = false;
+            mainWindow.SinglePreview(AktiveImage_Url, false);
+            mainWindow.Show_Beschriftung = true;
 
             // Read after SinglePreview; this size sets the render target in Set_Beschr_Image.
-            Image_Size = new System.Windows.Size(THIS.AktivePreviewImage.PixelWidth, THIS.AktivePreviewImage.PixelHeight);
-            ImageBrush Aktive_Preview = new ImageBrush(THIS.AktivePreviewImage);
+            Image_Size = new System.Windows.Size(mainWindow.AktivePreviewImage.PixelWidth, mainWindow.AktivePreviewImage.PixelHeight);
+            ImageBrush Aktive_Preview = new ImageBrush(mainWindow.AktivePreviewImage);
             Aktive_Preview.Stretch = Stretch.Uniform;
             Aktive_Image.Background = Aktive_Preview;
 
@@ -1003,11 +1003,11 @@ namespace ImageResizer
         /// </summary>
         private void Aktive_Beschriftung_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            MainWindow THIS = Application.Current.MainWindow as MainWindow;
+            MainWindow mainWindow = Application.Current.MainWindow as MainWindow;
             Cut_Image.Bild_Beschriften_Setzen(false);
 
-            THIS.Show_Beschriftung = true;
-            THIS.SinglePreview(AktiveImage_Url, true);
+            mainWindow.Show_Beschriftung = true;
+            mainWindow.SinglePreview(AktiveImage_Url, true);
         }
 
         /// <summary>
@@ -1080,7 +1080,7 @@ namespace ImageResizer
         /// </summary>
         private void btn_SAVE_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            string url_for_deserialize = String.Empty;
+            string url_for_serialize = String.Empty;
             SaveFileDialog save = new SaveFileDialog();
             save.Filter = "rEASYze files (*.rsz)|*.rsz";
             // lbl_Profil shows "---" until a profile is saved or loaded; that is not an existing
@@ -1105,11 +1105,11 @@ namespace ImageResizer
             // typed.
             if (System.IO.Path.HasExtension(save.FileName) == false)
             {
-                url_for_deserialize = save.FileName + ".rsz";
+                url_for_serialize = save.FileName + ".rsz";
             }
             else
             {
-                url_for_deserialize = save.FileName;
+                url_for_serialize = save.FileName;
             }
 
             Beschriftung_Save beschriftung_Save = new Beschriftung_Save();
@@ -1119,11 +1119,11 @@ namespace ImageResizer
             beschriftung_Save.Rechts_Unten = new BeschriftungsBild_Save(this.Rechts_Unten);
             beschriftung_Save.Mitte = new BeschriftungsBild_Save(this.Mitte);
 
-            beschriftung_Save.Serialize(url_for_deserialize);
+            beschriftung_Save.Serialize(url_for_serialize);
 
-            lbl_Profil.Content = url_for_deserialize.ToString();
+            lbl_Profil.Content = url_for_serialize.ToString();
 
-            Einstellungen.AktiveProfilePath = url_for_deserialize.ToString();
+            Einstellungen.AktiveProfilePath = url_for_serialize.ToString();
         }
         private void btn_LOAD_MouseDown(object sender, MouseButtonEventArgs e)
         {

@@ -64,7 +64,7 @@ namespace ImageResizer
 
         public bool Cutt { get; private set; }
 
-        public bool CLipBoard { get; set; }
+        public bool ClipBoard { get; set; }
 
         public string AktivePreviewImage { get; private set; }
 
@@ -97,7 +97,7 @@ namespace ImageResizer
         public Size OriginalImageSize {get; private set; }
         private System.Windows.Size NewImageSize { get; set; }
 
-        public Size Textlenght = new Size(0, 0);
+        public Size Textlength = new Size(0, 0);
 
         public Beschriften_Grid BeschrWindow = new Beschriften_Grid();
 
@@ -476,9 +476,7 @@ namespace ImageResizer
                 bitmap.Dispose();
                 bitmap = null;
 
-                BitmapImage image = previewImage;
-
-                var brush = new ImageBrush(image);
+                var brush = new ImageBrush(previewImage);
                 brush.Stretch = Stretch.Uniform;
                 Grid_BG.Width = widthSize;
                 Grid_BG.Height = heightSize;
@@ -487,7 +485,6 @@ namespace ImageResizer
                 Grid_BG.UpdateLayout();
                 Grid_BG.Background = brush;
 
-                image = null;
                 previewImage = null;                
             }
             catch (Exception)
@@ -514,17 +511,17 @@ namespace ImageResizer
             if (aktiveImage == string.Empty || aktiveImage == null) return;
             AktivePreviewImage = aktiveImage;
 
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
-            App.SinglePreview(aktiveImage, window);
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
+            mainWindow.SinglePreview(aktiveImage, window);
 
             // With window false, the panel itself is refreshed, and only if it is showing.
             if (!window)
             {
                 if (this.Visibility == Visibility.Visible)
                 {
-                    // Called after SinglePreview, whose App.AktivePreviewImage it reads.
-                    SetPreviewImage(App.AktivePreviewImage, AktivePreviewImage);
-                    AktiveImage = App.AktivePreviewImage;
+                    // Called after SinglePreview, whose mainWindow.AktivePreviewImage it reads.
+                    SetPreviewImage(mainWindow.AktivePreviewImage, AktivePreviewImage);
+                    AktiveImage = mainWindow.AktivePreviewImage;
                 }
 
                 // Keeps the watermark editor on the same image when it is open.
@@ -836,8 +833,8 @@ namespace ImageResizer
                 BG_CutImage.Visibility = Visibility.Visible;
             }
 
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
-            App.Check_EASYWatermark();
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
+            mainWindow.Check_EASYWatermark();
 
             this.UpdateLayout();            
         }
@@ -848,14 +845,14 @@ namespace ImageResizer
         {
             if (AktivePreviewImage == string.Empty || AktivePreviewImage == null) return;
             // The flag is set before the conversion and is not cleared here.
-            CLipBoard = true;
+            ClipBoard = true;
 
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
 
             List<string> imagePath = new List<string>();
             imagePath.Add(AktivePreviewImage);
             // ConvertToImage takes a list, so the single image is wrapped in one.
-            App.ConvertToImage(imagePath);
+            mainWindow.ConvertToImage(imagePath);
         }
 
         private void BTN_SINGLE_SAVE_MouseDown(object sender, MouseButtonEventArgs e)
@@ -863,8 +860,8 @@ namespace ImageResizer
             if (AktivePreviewImage == string.Empty || AktivePreviewImage == null) return;
 
             // Without the clipboard flag, ConvertToImage saves the image into a chosen folder.
-            MainWindow App = System.Windows.Application.Current.MainWindow as MainWindow;
-            App.ConvertToImage(new List<string>() { AktivePreviewImage });
+            MainWindow mainWindow = System.Windows.Application.Current.MainWindow as MainWindow;
+            mainWindow.ConvertToImage(new List<string>() { AktivePreviewImage });
         }
 
         #region Rezise_Move Methoden

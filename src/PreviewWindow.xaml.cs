@@ -17,14 +17,12 @@ namespace ImageResizer
         int Zähler;
 
         /// <summary>
-        /// Keeps the caller's list itself rather than the empty one created just before, and shows
-        /// the first picture, since Zähler starts at 0.
+        /// Keeps the caller's list itself and shows the first picture, since Zähler starts at 0.
         /// </summary>
         public PreviewWindow(List <BitmapImage> bilder)
         {
             InitializeComponent();
 
-            images = new List<BitmapImage>();
             images = bilder;
 
             // With no pictures the window stays blank: no counter, no hover or key handlers, and
@@ -39,11 +37,11 @@ namespace ImageResizer
             STK.Source = images[Zähler];
 
 
-            btn_Left.MouseMove += (param0, param1) => { btn_Left.Opacity = 0.5; };
-            btn_Left.MouseLeave += (param0, param1) => { btn_Left.Opacity = 1; };
+            btn_Left.MouseMove += (o, a) => { btn_Left.Opacity = 0.5; };
+            btn_Left.MouseLeave += (o, a) => { btn_Left.Opacity = 1; };
 
-            btn_Right.MouseMove += (param0, param1) => { btn_Right.Opacity = 0.5; };
-            btn_Right.MouseLeave += (param0, param1) => { btn_Right.Opacity = 1; };
+            btn_Right.MouseMove += (o, a) => { btn_Right.Opacity = 0.5; };
+            btn_Right.MouseLeave += (o, a) => { btn_Right.Opacity = 1; };
 
             Counter(Zähler);
 
