@@ -6,9 +6,9 @@ using System.Windows.Input;
 namespace ImageResizer
 {
     /// <summary>
-    /// Interaction logic for DroDownMenu.xaml
+    /// Interaction logic for DropDownMenu.xaml
     /// </summary>
-    public partial class DroDownMenu : UserControl
+    public partial class DropDownMenu : UserControl
     {
         /// <summary>
         /// Open state of the list; toggled by clicks on the control and forced closed whenever the
@@ -27,12 +27,12 @@ namespace ImageResizer
         /// </summary>
         private string Standart;
 
-        public DroDownMenu()
+        public DropDownMenu()
         {
             InitializeComponent();
-            this.MouseDown += new MouseButtonEventHandler(DroDownMenu_MouseDown);
-            this.MouseLeave += new MouseEventHandler(DroDownMenu_MouseLeave);
-            this.MouseMove += new MouseEventHandler(DroDownMenu_MouseMove);
+            this.MouseDown += new MouseButtonEventHandler(DropDownMenu_MouseDown);
+            this.MouseLeave += new MouseEventHandler(DropDownMenu_MouseLeave);
+            this.MouseMove += new MouseEventHandler(DropDownMenu_MouseMove);
             Drop = false;
             STP_Items.Height = 0;
             Changed = false;
@@ -41,19 +41,19 @@ namespace ImageResizer
             Zurücksetzen();
         }
 
-        void DroDownMenu_MouseMove(object sender, MouseEventArgs e)
+        void DropDownMenu_MouseMove(object sender, MouseEventArgs e)
         {
             lbl_StartText.Opacity = .5;
         }
 
-        void DroDownMenu_MouseLeave(object sender, MouseEventArgs e)
+        void DropDownMenu_MouseLeave(object sender, MouseEventArgs e)
         {
             Drop = false;
             DropInOut(Drop);
             lbl_StartText.Opacity = 1;
         }
 
-        void DroDownMenu_MouseDown(object sender, MouseButtonEventArgs e)
+        void DropDownMenu_MouseDown(object sender, MouseButtonEventArgs e)
         {
             Drop = !Drop;
             DropInOut(Drop);
