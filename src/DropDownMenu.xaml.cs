@@ -14,7 +14,7 @@ namespace ImageResizer
         /// Open state of the list; toggled by clicks on the control and forced closed whenever the
         /// pointer leaves.
         /// </summary>
-        public bool Drop { get; private set; }
+        public bool DroppedDown { get; private set; }
 
         public string AktiveText { get; private set; }
         /// <summary>
@@ -33,7 +33,7 @@ namespace ImageResizer
             this.MouseDown += new MouseButtonEventHandler(DropDownMenu_MouseDown);
             this.MouseLeave += new MouseEventHandler(DropDownMenu_MouseLeave);
             this.MouseMove += new MouseEventHandler(DropDownMenu_MouseMove);
-            Drop = false;
+            DroppedDown = false;
             STP_Items.Height = 0;
             Changed = false;
             // Runs before any item exists, so the label and AktiveText start as null until
@@ -48,15 +48,15 @@ namespace ImageResizer
 
         void DropDownMenu_MouseLeave(object sender, MouseEventArgs e)
         {
-            Drop = false;
-            DropInOut(Drop);
+            DroppedDown = false;
+            DropInOut(DroppedDown);
             lbl_StartText.Opacity = 1;
         }
 
         void DropDownMenu_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            Drop = !Drop;
-            DropInOut(Drop);
+            DroppedDown = !DroppedDown;
+            DropInOut(DroppedDown);
         }
 
         /// <summary>
