@@ -77,11 +77,11 @@ namespace ImageResizer
         /// Index is zero based; an index outside the list leaves everything unchanged. Unlike a
         /// click, it does not touch Changed or the label colour.
         /// </summary>
-        public void SetAktiveItem(int count)
+        public void SetAktiveItem(int index)
         {
             for (int z = 0; z < STP_Items.Children.Count; z++)
             {
-                if(count == z)
+                if(index == z)
                 {
                     DropDownItem item = STP_Items.Children[z] as DropDownItem;
 
