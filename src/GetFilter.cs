@@ -178,7 +178,7 @@ namespace ImageResizer
 
         public static ImageAttributes Saturation()
         {
-            float contrast = Saturation_Value;
+            float saturation = Saturation_Value;
 
             float redLum = 0.3086f;
             float greenLum = 0.6094f;
@@ -186,15 +186,15 @@ namespace ImageResizer
 
             // Each weight moves toward luminance: 0 gives a full grey image, 1 the identity, above
             // 1 stronger colours.
-            float redValue = (1.0f - contrast) * redLum;
-            float greenValue = (1.0f - contrast) * greenLum;
-            float blueValue = (1.0f - contrast) * blueLum;
+            float redValue = (1.0f - saturation) * redLum;
+            float greenValue = (1.0f - saturation) * greenLum;
+            float blueValue = (1.0f - saturation) * blueLum;
 
             ImageAttributes imageAttributes = new ImageAttributes();
             
-            float[][] array = { new float[] { redValue + contrast, redValue, redValue, 0, 0 },
-                              new float[] { greenValue, greenValue + contrast, greenValue, 0, 0 },
-                              new float[] { blueValue, blueValue, blueValue + contrast, 0, 0 },
+            float[][] array = { new float[] { redValue + saturation, redValue, redValue, 0, 0 },
+                              new float[] { greenValue, greenValue + saturation, greenValue, 0, 0 },
+                              new float[] { blueValue, blueValue, blueValue + saturation, 0, 0 },
                               new float[] { 0, 0, 0, 1, 0 },
                               new float[] { 0, 0, 0, 0, 1 }
                             };
