@@ -207,18 +207,18 @@ namespace ImageResizer
         public static ImageAttributes Color()
         {
 
-            // Same mid-grey centring as Contrast, per channel: Red_Value 1.5 gives a = -0.25,
-            // keeping 0.5 at 0.5.
-            float a = (1f - Red_Value) / 2F;
-            float b = (1f - Green_Value) / 2F;
-            float c = (1f - Blue_Value) / 2F;
+            // Same mid-grey centring as Contrast, per channel: Red_Value 1.5 gives redOffset =
+            // -0.25, keeping 0.5 at 0.5.
+            float redOffset = (1f - Red_Value) / 2F;
+            float greenOffset = (1f - Green_Value) / 2F;
+            float blueOffset = (1f - Blue_Value) / 2F;
 
             ImageAttributes imageAttributes = new ImageAttributes();
             float[][] array = { new float[] { Red_Value, 0, 0, 0, 0 }, //red
                               new float[] { 0, Green_Value, 0, 0, 0 }, //green
                               new float[] { 0, 0, Blue_Value, 0, 0 }, //blue
                               new float[] { 0, 0, 0, 1, 0 }, //alpha
-                              new float[] { a, b, c, 0, 1 }
+                              new float[] { redOffset, greenOffset, blueOffset, 0, 1 }
                             };
 
             ColorMatrix colorMatrix = new ColorMatrix(array);
