@@ -331,10 +331,10 @@ namespace ImageResizer
             }
             
             //Draw Filter on Bitmap
-            System.Drawing.Graphics gpu = System.Drawing.Graphics.FromImage(origImage_bitmap);
+            System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(origImage_bitmap);
             // Source and destination are the same bitmap, so the filtered pixels overwrite the
             // originals in place.
-            gpu.DrawImage(origImage_bitmap, new System.Drawing.Rectangle(0, 0, origImage.PixelWidth, origImage.PixelHeight),
+            graphics.DrawImage(origImage_bitmap, new System.Drawing.Rectangle(0, 0, origImage.PixelWidth, origImage.PixelHeight),
                 0, 0, origImage.PixelWidth, origImage.PixelHeight, System.Drawing.GraphicsUnit.Pixel, imageAttributes);
 
             // Convert Systen.Drawing.Bitmap to BitmapImage
@@ -352,7 +352,7 @@ namespace ImageResizer
             newImage.StreamSource = contextMemoryStream;
             newImage.EndInit();
             contextMemoryStream.Close();
-            gpu.Dispose();
+            graphics.Dispose();
             origImage = null;
 
             // Disposed after use, so the caller must not reuse the passed attributes.
