@@ -36,10 +36,10 @@ namespace ImageResizer
         #endregion
 
         #region Dropping  And Maping
-        public event EventHandler Finisch_Drop;
-        protected virtual void OnFinisch_Drop(EventArgs e)
+        public event EventHandler Finish_Drop;
+        protected virtual void OnFinish_Drop(EventArgs e)
         {
-            EventHandler handler = Finisch_Drop;
+            EventHandler handler = Finish_Drop;
             if (handler != null) handler(this, e);
         }
 
@@ -164,7 +164,7 @@ namespace ImageResizer
                     int P = Drag_source.PositionInList;
 
                     // Only the two PositionInList values are swapped here; the tiles keep their
-                    // images until Finisch_Drop subscribers act on the new positions.
+                    // images until Finish_Drop subscribers act on the new positions.
                     AktiveImage.PositionInList = P;
                     Drag_source.PositionInList = S;
 
@@ -184,7 +184,7 @@ namespace ImageResizer
 
                 // This is reached after the swap and also when the data has no FileDrop entry; the
                 // early return above skips it.
-                OnFinisch_Drop(e);
+                OnFinish_Drop(e);
             }
             catch (Exception ee)
             {

@@ -29,7 +29,7 @@ namespace ImageResizer
             {
                 item.BTN_BROWSE.MouseDown += BTN_BROWSE_MouseDown;
                 item.BTN_Delete.MouseDown += BTN_Delete_MouseDown;
-                item.Finisch_Drop += img_Finisch_Drop;
+                item.Finish_Drop += img_Finish_Drop;
                 item.MouseDown += img_MouseDown;
             }
             Get_PreviewCollageImage();
@@ -66,7 +66,7 @@ namespace ImageResizer
 
         }
 
-        void img_Finisch_Drop(object sender, EventArgs e)
+        void img_Finish_Drop(object sender, EventArgs e)
         {
             UpdateCollage_Index();
             Activate_Zurücksetzen();
