@@ -160,13 +160,13 @@ namespace ImageResizer
                         return;
 
                     //get the position in the list
-                    int S = AktiveImage.PositionInList;
-                    int P = Drag_source.PositionInList;
+                    int targetPosition = AktiveImage.PositionInList;
+                    int sourcePosition = Drag_source.PositionInList;
 
                     // Only the two PositionInList values are swapped here; the tiles keep their
                     // images until Finish_Drop subscribers act on the new positions.
-                    AktiveImage.PositionInList = P;
-                    Drag_source.PositionInList = S;
+                    AktiveImage.PositionInList = sourcePosition;
+                    Drag_source.PositionInList = targetPosition;
 
                     Drag_source = null;
 
