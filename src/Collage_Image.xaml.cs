@@ -291,10 +291,10 @@ namespace ImageResizer
                 // 600x1200 it is 0.4, giving 240x480. Images within 640x480 keep factor 1.
                 double w = tmp.Width > 640 ? 640.0 / tmp.Width : 1;
                 double h = tmp.Height > 480 ? 480.0 / tmp.Height : 1;
-                double ges_h = tmp.Width > tmp.Height ? w : h;
+                double faktor = tmp.Width > tmp.Height ? w : h;
 
-                double x =tmp.Width * ges_h;
-                double y =tmp.Height * ges_h;
+                double breite =tmp.Width * faktor;
+                double höhe =tmp.Height * faktor;
                 tmp.Dispose();
                 #endregion
 
@@ -303,8 +303,8 @@ namespace ImageResizer
                 bitmap.UriSource = new System.Uri(path, UriKind.RelativeOrAbsolute);
                 // Width and height both come from the same factor, so the decoded image keeps its
                 // aspect ratio.
-                bitmap.DecodePixelWidth =(int)x;
-                bitmap.DecodePixelHeight = (int)y;
+                bitmap.DecodePixelWidth =(int)breite;
+                bitmap.DecodePixelHeight = (int)höhe;
                 bitmap.EndInit();
                 AktiveImage.Image = bitmap;
                 AktiveImage.ImageUrl = path;
