@@ -1,14 +1,13 @@
 using System.Collections.Generic;
 using System.Windows.Controls;
 using System.Windows.Input;
-using System.Windows.Markup;
 
 namespace ImageResizer
 {
     /// <summary>
     /// Interaktionslogik für Imgaeslider.xaml
     /// </summary>
-    public partial class Imageslider : UserControl, IComponentConnector
+    public partial class Imageslider : UserControl
     {
         #region [ Public Properties ]
 
