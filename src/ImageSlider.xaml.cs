@@ -5,7 +5,7 @@ using System.Windows.Input;
 namespace ImageResizer
 {
     /// <summary>
-    /// Interaktionslogik für Imgaeslider.xaml
+    /// Interaktionslogik für ImageSlider.xaml
     /// </summary>
     public partial class Imageslider : UserControl
     {
