@@ -6,7 +6,6 @@ using System.Windows.Media;
 using System.Windows.Media.Imaging;
 using System.Windows.Media.Effects;
 using System.Drawing;
-using MessageBoxa = System.Windows.Forms.MessageBox;
 
 namespace ImageResizer
 {
