@@ -27,7 +27,7 @@ namespace ImageResizer.Collagen
             }
         }
 
-        public void Add_Item(DropDown_Collage_Item item, int colum, int row)
+        public void Add_Item(DropDown_Collage_Item item, int column, int row)
         {
             // Only the first item added becomes active and is highlighted; AktiveItem is a
             // separate copy, so later clicks copy the values into it rather than replace it.
@@ -41,7 +41,7 @@ namespace ImageResizer.Collagen
             BG_Grid.Children.Add(item);
 
             Grid.SetRow(item, row);
-            Grid.SetColumn(item, colum);
+            Grid.SetColumn(item, column);
 
             item.MouseDown += item_MouseDown;
 
