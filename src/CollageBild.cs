@@ -20,9 +20,9 @@ namespace ImageResizer
         {
             // Crop size is the pixel size minus the margins, e.g. 800 wide with 100 left and 50
             // right gives a 650-pixel-wide crop starting at x = 100.
-            int BreiteVorher = Image.PixelWidth - (Pos_Links + Pos_Rechts);
-            int Höhevorher = Image.PixelHeight - (Pos_Oben + Pos_Unten);
-            CroppedBitmap cropped = new CroppedBitmap(Image, new Int32Rect(Pos_Links, Pos_Oben, BreiteVorher, Höhevorher));
+            int NeueBreite = Image.PixelWidth - (Pos_Links + Pos_Rechts);
+            int NeueHöhe = Image.PixelHeight - (Pos_Oben + Pos_Unten);
+            CroppedBitmap cropped = new CroppedBitmap(Image, new Int32Rect(Pos_Links, Pos_Oben, NeueBreite, NeueHöhe));
             MemoryStream stream = new MemoryStream();
 
             PngBitmapEncoder e = new PngBitmapEncoder();
