@@ -36,10 +36,10 @@ namespace ImageResizer
         #endregion
 
         #region Dropping  And Maping
-        public event EventHandler Finisch_Drop;
-        protected virtual void OnFinisch_Drop(EventArgs e)
+        public event EventHandler Finish_Drop;
+        protected virtual void OnFinish_Drop(EventArgs e)
         {
-            EventHandler handler = Finisch_Drop;
+            EventHandler handler = Finish_Drop;
             if (handler != null) handler(this, e);
         }
 
@@ -160,13 +160,13 @@ namespace ImageResizer
                         return;
 
                     //get the position in the list
-                    int S = AktiveImage.PositionInList;
-                    int P = Drag_source.PositionInList;
+                    int targetPosition = AktiveImage.PositionInList;
+                    int sourcePosition = Drag_source.PositionInList;
 
                     // Only the two PositionInList values are swapped here; the tiles keep their
-                    // images until Finisch_Drop subscribers act on the new positions.
-                    AktiveImage.PositionInList = P;
-                    Drag_source.PositionInList = S;
+                    // images until Finish_Drop subscribers act on the new positions.
+                    AktiveImage.PositionInList = sourcePosition;
+                    Drag_source.PositionInList = targetPosition;
 
                     Drag_source = null;
 
@@ -184,11 +184,11 @@ namespace ImageResizer
 
                 // This is reached after the swap and also when the data has no FileDrop entry; the
                 // early return above skips it.
-                OnFinisch_Drop(e);
+                OnFinish_Drop(e);
             }
             catch (Exception ee)
             {
-                MessageBox.Show(ee.Message.ToString());
+                MessageBox.Show(ee.Message);
             }
         }
 
@@ -291,10 +291,10 @@ namespace ImageResizer
                 // 600x1200 it is 0.4, giving 240x480. Images within 640x480 keep factor 1.
                 double w = tmp.Width > 640 ? 640.0 / tmp.Width : 1;
                 double h = tmp.Height > 480 ? 480.0 / tmp.Height : 1;
-                double ges_h = tmp.Width > tmp.Height ? w : h;
+                double faktor = tmp.Width > tmp.Height ? w : h;
 
-                double x =tmp.Width * ges_h;
-                double y =tmp.Height * ges_h;
+                double breite =tmp.Width * faktor;
+                double höhe =tmp.Height * faktor;
                 tmp.Dispose();
                 #endregion
 
@@ -303,8 +303,8 @@ namespace ImageResizer
                 bitmap.UriSource = new System.Uri(path, UriKind.RelativeOrAbsolute);
                 // Width and height both come from the same factor, so the decoded image keeps its
                 // aspect ratio.
-                bitmap.DecodePixelWidth =(int)x;
-                bitmap.DecodePixelHeight = (int)y;
+                bitmap.DecodePixelWidth =(int)breite;
+                bitmap.DecodePixelHeight = (int)höhe;
                 bitmap.EndInit();
                 AktiveImage.Image = bitmap;
                 AktiveImage.ImageUrl = path;
@@ -321,7 +321,7 @@ namespace ImageResizer
             }
             catch (Exception ee)
             {
-                MessageBox.Show(ee.Message.ToString());
+                MessageBox.Show(ee.Message);
             }
         }
 

@@ -178,7 +178,7 @@ namespace ImageResizer
 
         public static ImageAttributes Saturation()
         {
-            float contrast = Saturation_Value;
+            float saturation = Saturation_Value;
 
             float redLum = 0.3086f;
             float greenLum = 0.6094f;
@@ -186,15 +186,15 @@ namespace ImageResizer
 
             // Each weight moves toward luminance: 0 gives a full grey image, 1 the identity, above
             // 1 stronger colours.
-            float redValue = (1.0f - contrast) * redLum;
-            float greenValue = (1.0f - contrast) * greenLum;
-            float blueValue = (1.0f - contrast) * blueLum;
+            float redValue = (1.0f - saturation) * redLum;
+            float greenValue = (1.0f - saturation) * greenLum;
+            float blueValue = (1.0f - saturation) * blueLum;
 
             ImageAttributes imageAttributes = new ImageAttributes();
             
-            float[][] array = { new float[] { redValue + contrast, redValue, redValue, 0, 0 },
-                              new float[] { greenValue, greenValue + contrast, greenValue, 0, 0 },
-                              new float[] { blueValue, blueValue, blueValue + contrast, 0, 0 },
+            float[][] array = { new float[] { redValue + saturation, redValue, redValue, 0, 0 },
+                              new float[] { greenValue, greenValue + saturation, greenValue, 0, 0 },
+                              new float[] { blueValue, blueValue, blueValue + saturation, 0, 0 },
                               new float[] { 0, 0, 0, 1, 0 },
                               new float[] { 0, 0, 0, 0, 1 }
                             };
@@ -207,18 +207,18 @@ namespace ImageResizer
         public static ImageAttributes Color()
         {
 
-            // Same mid-grey centring as Contrast, per channel: Red_Value 1.5 gives a = -0.25,
-            // keeping 0.5 at 0.5.
-            float a = (1f - Red_Value) / 2F;
-            float b = (1f - Green_Value) / 2F;
-            float c = (1f - Blue_Value) / 2F;
+            // Same mid-grey centring as Contrast, per channel: Red_Value 1.5 gives redOffset =
+            // -0.25, keeping 0.5 at 0.5.
+            float redOffset = (1f - Red_Value) / 2F;
+            float greenOffset = (1f - Green_Value) / 2F;
+            float blueOffset = (1f - Blue_Value) / 2F;
 
             ImageAttributes imageAttributes = new ImageAttributes();
             float[][] array = { new float[] { Red_Value, 0, 0, 0, 0 }, //red
                               new float[] { 0, Green_Value, 0, 0, 0 }, //green
                               new float[] { 0, 0, Blue_Value, 0, 0 }, //blue
                               new float[] { 0, 0, 0, 1, 0 }, //alpha
-                              new float[] { a, b, c, 0, 1 }
+                              new float[] { redOffset, greenOffset, blueOffset, 0, 1 }
                             };
 
             ColorMatrix colorMatrix = new ColorMatrix(array);
@@ -331,10 +331,10 @@ namespace ImageResizer
             }
             
             //Draw Filter on Bitmap
-            System.Drawing.Graphics gpu = System.Drawing.Graphics.FromImage(origImage_bitmap);
+            System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(origImage_bitmap);
             // Source and destination are the same bitmap, so the filtered pixels overwrite the
             // originals in place.
-            gpu.DrawImage(origImage_bitmap, new System.Drawing.Rectangle(0, 0, origImage.PixelWidth, origImage.PixelHeight),
+            graphics.DrawImage(origImage_bitmap, new System.Drawing.Rectangle(0, 0, origImage.PixelWidth, origImage.PixelHeight),
                 0, 0, origImage.PixelWidth, origImage.PixelHeight, System.Drawing.GraphicsUnit.Pixel, imageAttributes);
 
             // Convert Systen.Drawing.Bitmap to BitmapImage
@@ -352,7 +352,7 @@ namespace ImageResizer
             newImage.StreamSource = contextMemoryStream;
             newImage.EndInit();
             contextMemoryStream.Close();
-            gpu.Dispose();
+            graphics.Dispose();
             origImage = null;
 
             // Disposed after use, so the caller must not reuse the passed attributes.

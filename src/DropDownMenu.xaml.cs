@@ -6,15 +6,15 @@ using System.Windows.Input;
 namespace ImageResizer
 {
     /// <summary>
-    /// Interaction logic for DroDownMenu.xaml
+    /// Interaction logic for DropDownMenu.xaml
     /// </summary>
-    public partial class DroDownMenu : UserControl
+    public partial class DropDownMenu : UserControl
     {
         /// <summary>
         /// Open state of the list; toggled by clicks on the control and forced closed whenever the
         /// pointer leaves.
         /// </summary>
-        public bool Drop { get; private set; }
+        public bool DroppedDown { get; private set; }
 
         public string AktiveText { get; private set; }
         /// <summary>
@@ -27,13 +27,13 @@ namespace ImageResizer
         /// </summary>
         private string Standart;
 
-        public DroDownMenu()
+        public DropDownMenu()
         {
             InitializeComponent();
-            this.MouseDown += new MouseButtonEventHandler(DroDownMenu_MouseDown);
-            this.MouseLeave += new MouseEventHandler(DroDownMenu_MouseLeave);
-            this.MouseMove += new MouseEventHandler(DroDownMenu_MouseMove);
-            Drop = false;
+            this.MouseDown += new MouseButtonEventHandler(DropDownMenu_MouseDown);
+            this.MouseLeave += new MouseEventHandler(DropDownMenu_MouseLeave);
+            this.MouseMove += new MouseEventHandler(DropDownMenu_MouseMove);
+            DroppedDown = false;
             STP_Items.Height = 0;
             Changed = false;
             // Runs before any item exists, so the label and AktiveText start as null until
@@ -41,22 +41,22 @@ namespace ImageResizer
             Zurücksetzen();
         }
 
-        void DroDownMenu_MouseMove(object sender, MouseEventArgs e)
+        void DropDownMenu_MouseMove(object sender, MouseEventArgs e)
         {
             lbl_StartText.Opacity = .5;
         }
 
-        void DroDownMenu_MouseLeave(object sender, MouseEventArgs e)
+        void DropDownMenu_MouseLeave(object sender, MouseEventArgs e)
         {
-            Drop = false;
-            DropInOut(Drop);
+            DroppedDown = false;
+            DropInOut(DroppedDown);
             lbl_StartText.Opacity = 1;
         }
 
-        void DroDownMenu_MouseDown(object sender, MouseButtonEventArgs e)
+        void DropDownMenu_MouseDown(object sender, MouseButtonEventArgs e)
         {
-            Drop = !Drop;
-            DropInOut(Drop);
+            DroppedDown = !DroppedDown;
+            DropInOut(DroppedDown);
         }
 
         /// <summary>
@@ -77,11 +77,11 @@ namespace ImageResizer
         /// Index is zero based; an index outside the list leaves everything unchanged. Unlike a
         /// click, it does not touch Changed or the label colour.
         /// </summary>
-        public void SetAktiveItem(int count)
+        public void SetAktiveItem(int index)
         {
             for (int z = 0; z < STP_Items.Children.Count; z++)
             {
-                if(count == z)
+                if(index == z)
                 {
                     DropDownItem item = STP_Items.Children[z] as DropDownItem;
 
