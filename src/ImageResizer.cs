@@ -242,9 +242,9 @@ class ImageResizer
             System.Console.WriteLine("Parameters marked with (*) are required.");
             // The log sits beside the executable. Only the exception message is appended, with no
             // input path.
-            System.IO.FileStream outStream = new System.IO.FileStream(Application.StartupPath.ToString() + "\\ERROR_RESIZER.txt", FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
+            System.IO.FileStream outStream = new System.IO.FileStream(Application.StartupPath + "\\ERROR_RESIZER.txt", FileMode.Append, FileAccess.Write, FileShare.ReadWrite);
             System.IO.StreamWriter writerObj = new System.IO.StreamWriter(outStream);
-            writerObj.WriteLine(e.Message.ToString());
+            writerObj.WriteLine(e.Message);
             writerObj.Flush();
             writerObj.Close();
         }
