@@ -1121,9 +1121,9 @@ namespace ImageResizer
 
             beschriftung_Save.Serialize(url_for_serialize);
 
-            lbl_Profil.Content = url_for_serialize.ToString();
+            lbl_Profil.Content = url_for_serialize;
 
-            Einstellungen.AktiveProfilePath = url_for_serialize.ToString();
+            Einstellungen.AktiveProfilePath = url_for_serialize;
         }
         private void btn_LOAD_MouseDown(object sender, MouseButtonEventArgs e)
         {
