@@ -721,6 +721,7 @@ namespace ImageResizer
                 var encoder = new PngBitmapEncoder();
                 encoder.Frames.Add(BitmapFrame.Create(_renderTargetBitmap));
                 encoder.Save(stream);
+                stream.Position = 0;
 
                 var bitmapImage = new System.Windows.Media.Imaging.BitmapImage();
 
